@@ -164,6 +164,7 @@ Public Class FranceVivace
                 'PickUp startTime
                 Dim startTime As String = ComUtil.GetSubstring(tuneInfo, """>", "</a>", 0)
                 If startTime Is Nothing Then
+                    idxTuneInfo -= 25
                     Continue Do
                 Else
                     startTime = startTime.Trim()

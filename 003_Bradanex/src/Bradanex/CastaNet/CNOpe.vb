@@ -23,7 +23,7 @@ Namespace Bradanex.CastaNet
             End Get
         End Property
 
-        Private Shared sEvidence As Security.Policy.Evidence
+        Private Shared sEvidence As Global.System.Security.Policy.Evidence
 
         Private Shared sStationInstances As New Dictionary(Of ICNStation, CNSaveStationInit)
 
@@ -31,13 +31,13 @@ Namespace Bradanex.CastaNet
 
         Shared Sub New()
             ' Plug-in assemblies are loaded with this Internet-zone evidence.
-            Dim zone As New System.Security.Policy.Zone(Security.SecurityZone.Internet)
+            Dim zone As New System.Security.Policy.Zone(Global.System.Security.SecurityZone.Internet)
             Dim _zone As Object() = {zone}
             Dim _host As Object() = {}
 
             ' ★サンドボックスの作成★
             ' インターネットゾーンの権限で読み込む
-            CNOpe.sEvidence = New Security.Policy.Evidence(_zone, _host)
+            CNOpe.sEvidence = New Global.System.Security.Policy.Evidence(_zone, _host)
 
         End Sub
 
@@ -286,8 +286,9 @@ Namespace Bradanex.CastaNet
                 Dim al As List(Of String()) = ope.PlayListCache(dateLcl)
                 For Each vs As String() In al
                     ' Entries are matched by No in index 8, and the flags are stored as text in 6
-                    ' and 7. An unknown date throws KeyNotFoundException and nothing is changed.
-                    If CInt(vs(8)) = no Then vs(6) = CStr(rsv) : vs(7) = CStr(rec)
+                    ' and 7. A TSV station's header line has no index 8 and is passed over. An
+                    ' unknown date throws KeyNotFoundException and nothing is changed.
+                    If vs.Length > 8 AndAlso CInt(vs(8)) = no Then vs(6) = CStr(rsv) : vs(7) = CStr(rec)
                 Next
             Catch ex As Exception
                 ComUtil.WriteLog(ex.ToString, 2)

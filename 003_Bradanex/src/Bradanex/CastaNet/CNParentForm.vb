@@ -1069,6 +1069,8 @@ Public Class CNParentForm
     ''' ended.
     ''' </summary>
     Private Sub CloseOpe()
+        ' The reservation form is only ever hidden, so its station list and widths are taken here.
+        If eRrf IsNot Nothing Then eRrf.CloseOpe()
         eDom.Save(CNConst.RecCatalogPath)
         CNOpe.XmlDoc.Save(CNConst.PlCatalogPath)
         SaveFormInfo()

@@ -173,6 +173,10 @@ Public Class CNRecListForm
         EraseRow()
     End Sub
 
+    Private Sub eTsMi_File_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eTsMi_File_Close.Click
+        Close()
+    End Sub
+
     Private Sub DataGridView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles DataGridView1.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' Handled stops the grid's own Enter handling from moving the selection before the
@@ -481,7 +485,7 @@ Public Class CNRecListForm
         For Each rw In DataTable1.Rows
             recTag = CType(rw("<rec>タグ"), XmlElement)
             cntNode = CType(recTag.GetElementsByTagName("contents")(0), XmlElement)
-            cntNode.InnerText = CStr(rw("内容 (編集できます)"))
+            cntNode.InnerText = Convert.ToString(rw("内容 (編集できます)"))
         Next
         ' Widths are saved back so SetRecListBind restores them next time. The hidden <rec> column
         ' has no stored width.

@@ -630,7 +630,7 @@ Public Class CNRsvRecForm
     ''' Writes the format SetStationComboBox reads back: station and URL on alternate lines, each
     ''' followed by NewLine.
     ''' </summary>
-    Private Sub CloseOpe()
+    Friend Sub CloseOpe()
         ' ＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊
         ' ＊                               "放送局"                                   ＊
         ' ＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊

@@ -147,7 +147,7 @@ Public Class CNUtil
             Dim rowCells As DataGridViewCellCollection = dgv.Rows(preFindRow).Cells, cellValues As New List(Of String)
             For Each cell As DataGridViewCell In rowCells
                 If cell.ValueType Is Type.GetType("System.String") Then
-                    cellValues.Add(cell.Value)
+                    cellValues.Add(Convert.ToString(cell.Value))
                 End If
             Next
             ' In regex mode FindStr is the raw pattern. An invalid pattern throws on the first
