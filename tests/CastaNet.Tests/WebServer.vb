@@ -4,7 +4,7 @@ Imports System.Threading
 
 ''' <summary>
 ''' Serves the files of the tests' data folder over HTTP on 127.0.0.1, for the playlist pages the
-''' stations fetch. A missing file gives 404.
+''' stations fetch. A folder gives its index.php, a missing file 404, and the query string is ignored.
 ''' </summary>
 Public Module WebServer
     Private ReadOnly sListener As HttpListener = Start()
@@ -33,6 +33,9 @@ Public Module WebServer
         Do
             Dim ctx As HttpListenerContext = l.GetContext()
             Dim file As String = Path.Combine(TestEnv.DataDir, ctx.Request.Url.AbsolutePath.TrimStart("/"c))
+            ' A folder URL gets its index page, as FranceVivace's first fetch (its template cut after
+            ' the last "/") expects.
+            If file.EndsWith("/") Then file &= "index.php"
             If IO.File.Exists(file) Then
                 Dim body As Byte() = IO.File.ReadAllBytes(file)
                 ctx.Response.ContentLength64 = body.Length

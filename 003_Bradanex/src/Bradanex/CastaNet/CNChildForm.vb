@@ -312,7 +312,8 @@ Public Class CNChildForm
         End If
     End Sub
     '
-    Private Sub CNChildForm_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    ' Closed, not FormClosed: Mono disposes an MDI child (its grid columns too) between the two.
+    Private Sub CNChildForm_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
         RaiseEvent DecrementPlayListFormNumEvent()
         CloseOpe(Me)
     End Sub
@@ -473,8 +474,6 @@ Public Class CNChildForm
     End Sub
     '
     Private Shared Sub SetPlayListBind(ByVal cf As CNChildForm)
-        ' DataSet1をバインドする.
-        cf.DataGridView1.DataMember = cf.DataTable1.TableName
         ' DataTable1をカラムにマッピングする.
         cf.DataColumn1.ColumnName = "No"
         ' These names are the string keys used everywhere (Cells("作曲"), Columns("予約") and so on).
@@ -510,6 +509,9 @@ Public Class CNChildForm
         dgvc6.DataPropertyName = cf.DataColumn6.ColumnName
         dgvc7.DataPropertyName = cf.DataColumn7.ColumnName
         dgvc8.DataPropertyName = cf.DataColumn8.ColumnName
+        ' DataSet1をバインドする. Bound last: Mono reads no cell values through DataPropertyNames
+        ' set after DataMember.
+        cf.DataGridView1.DataMember = cf.DataTable1.TableName
         dgvc1.Name = dgvc1.DataPropertyName
         dgvc9.Name = dgvc9.DataPropertyName
         dgvc10.Name = dgvc10.DataPropertyName
