@@ -593,6 +593,8 @@ Public Class CNChildForm
             newRow.DefaultCellStyle.ForeColor = CNInit.Disp_PlayListPlyColorF
             newRow.DefaultCellStyle.BackColor = CNInit.Disp_PlayListPlyColorB
         End If
+        ' Mono does not repaint a row when its DefaultCellStyle changes.
+        cf.DataGridView1.Invalidate()
         Return newRow
     End Function
     '

@@ -40,6 +40,9 @@ Public Class CNParentForm
     ''' </summary>
     Public Sub New()
         InitializeComponent()
+        ' Mono raises no MdiChildActivate when the last child closes; the MDI area's ControlRemoved
+        ' gives the parent that turn.
+        AddHandler Controls.OfType(Of MdiClient)().First().ControlRemoved, AddressOf CNParentForm_MdiChildActivate
 
         SetControls()
         SetVolCtrl(Nothing)
@@ -263,8 +266,9 @@ Public Class CNParentForm
         If dr = DialogResult.Yes Then
             Dim selDispName As String = eTvw_Stations.SelectedNode.Text
             ' The node is removed before the lookup below, which matches on the display name
-            ' rather than on the node.
-            eTvw_Stations.Nodes.Remove(eTvw_Stations.SelectedNode)
+            ' rather than on the node. The node sits under the TSV root, and Mono's root collection
+            ' removes only its own nodes, so the node removes itself.
+            eTvw_Stations.SelectedNode.Remove()
 
             Dim ocf As CNChildForm = GetOpenedChildForm(selDispName)
             If ocf IsNot Nothing Then
@@ -385,11 +389,8 @@ Public Class CNParentForm
                     "CastaNet", _
                     MessageBoxButtons.YesNo, _
                     MessageBoxIcon.Question)
-            If dr = DialogResult.Yes Then
-                cancel = False
-            Else
-                cancel = True
-            End If
+            ' A No to the recordings question above still cancels.
+            If dr <> DialogResult.Yes Then cancel = True
         End If
 
         e.Cancel = cancel
@@ -919,9 +920,10 @@ Public Class CNParentForm
 
     Private Sub ReMergeMenuAndToolStrip(ByVal icf As ICNChildForm)
         ' Reverting first leaves only the active child's items merged. With no active child, the
-        ' bare parent menus remain.
-        ToolStripManager.RevertMerge(MenuStrip1)
-        ToolStripManager.RevertMerge(Me.ToolStrip1)
+        ' bare parent menus remain. With nothing merged, Mono's RevertMerge throws where .NET
+        ' returns False.
+        Try : ToolStripManager.RevertMerge(MenuStrip1) : Catch ex As ArgumentNullException : End Try
+        Try : ToolStripManager.RevertMerge(Me.ToolStrip1) : Catch ex As ArgumentNullException : End Try
 
         If icf IsNot Nothing Then
             ToolStripManager.Merge(icf.MenuStrip_1, MenuStrip1)

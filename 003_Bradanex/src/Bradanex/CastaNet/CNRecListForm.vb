@@ -210,7 +210,8 @@ Public Class CNRecListForm
         End If
     End Sub
 
-    Private Sub CNRecListForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    ' Closed, not FormClosed: Mono disposes an MDI child (its grid columns too) between the two.
+    Private Sub CNRecListForm_FormClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         ' The count event is raised before CloseOpe writes notes and widths.
         RaiseEvent DecrementRecListFormNumEvent()
         CloseOpe()
@@ -316,7 +317,6 @@ Public Class CNRecListForm
         ToolStrip1.Visible = False
     End Sub
     Private Sub SetRecListBind()
-        DataGridView1.DataMember = DataTable1.TableName
         DataColumn1.ColumnName = "録音日時"
         DataColumn2.ColumnName = "放送局"
         DataColumn3.ColumnName = "形式"
@@ -346,6 +346,8 @@ Public Class CNRecListForm
         dgCol7.DataPropertyName = DataColumn7.ColumnName
         dgCol8.DataPropertyName = DataColumn8.ColumnName
         dgCol9.DataPropertyName = DataColumn9.ColumnName
+        ' Bound last: Mono reads no cell values through DataPropertyNames set after DataMember.
+        DataGridView1.DataMember = DataTable1.TableName
         dgCol1.Name = dgCol1.DataPropertyName
         dgCol2.Name = dgCol2.DataPropertyName
         dgCol3.Name = dgCol3.DataPropertyName

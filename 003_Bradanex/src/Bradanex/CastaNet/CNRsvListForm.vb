@@ -26,8 +26,6 @@ Public Class CNRsvListForm
 
     Private Sub SetRsvListBind()
 
-        ' The grid's DataSource is the whole DataSet, so the table must be chosen here.
-        DataGridView1.DataMember = DataTable1.TableName
         DataColumn1.ColumnName = "No"
         DataColumn9.ColumnName = "予約"
         DataColumn10.ColumnName = "録音"
@@ -101,6 +99,9 @@ Public Class CNRsvListForm
                 .HeaderText = .Name
             End With
         End With
+        ' The grid's DataSource is the whole DataSet, so the table must be chosen here. Bound last:
+        ' Mono reads no cell values through DataPropertyNames set after DataMember.
+        DataGridView1.DataMember = DataTable1.TableName
 
     End Sub
 

@@ -146,7 +146,8 @@ Public Class CNUtil
         While idx < scrEndRow
             Dim rowCells As DataGridViewCellCollection = dgv.Rows(preFindRow).Cells, cellValues As New List(Of String)
             For Each cell As DataGridViewCell In rowCells
-                If cell.ValueType Is Type.GetType("System.String") Then
+                ' Mono types bound text cells as Object, so their String values are taken as well.
+                If cell.ValueType Is Type.GetType("System.String") OrElse TypeOf cell.Value Is String Then
                     cellValues.Add(Convert.ToString(cell.Value))
                 End If
             Next
@@ -201,6 +202,8 @@ Public Class CNUtil
             idx += 1
         End While
         If bl Then
+            ' Mono keeps the earlier row selected too, though MultiSelect is off.
+            dgv.ClearSelection()
             dgv.Rows(preFindRow).Selected = True
             EnsureRow(dgv, preFindRow)
         Else

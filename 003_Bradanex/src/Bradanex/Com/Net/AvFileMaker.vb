@@ -214,7 +214,7 @@ Namespace Bradanex.Com.Net
 
         Private Function GetText(ByVal url As String) As String
             Dim req As System.Net.WebRequest = System.Net.WebRequest.Create(url)
-            req.Timeout = Me.eReadTimeout
+            If Me.eReadTimeout > 0 Then req.Timeout = Me.eReadTimeout
             SyncLock Me.eLock
                 If Me.eUserStop Then Return String.Empty
                 Me.eRequest = req

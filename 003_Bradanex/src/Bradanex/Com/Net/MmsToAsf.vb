@@ -9,6 +9,7 @@ Public Class MmsToAsf
     Private eCmdHeaderSend As New MmsCmdHeader
     Private eCmdHeaderReceive As New MmsCmdHeader
     Private eIsAsfHeaderStage As Boolean
+    Private eCmdEndIdx As Integer = -1
 
     Public Sub New(ByVal streamUrl As String, ByVal asfFilePath As String, _
         ByVal needConvertTimeCodeToRelative As Boolean, _
@@ -44,6 +45,14 @@ Public Class MmsToAsf
         Select Case GetPacketType(readLen)
             Case 2
                 sendData = ProcessReceiveCmdPacket(doneCd)
+                ' コマンドと同じ読み込みで届いたデータも処理する
+                If eCmdEndIdx = -1 Then
+                    ProcessAsfDataPacket(eBuffOffset, doneCd)
+                ElseIf eBuffOffset < eCmdEndIdx AndAlso eCmdEndIdx < readLen AndAlso doneCd = -1 Then
+                    Array.Copy(eReceiveBuff, eCmdEndIdx, eReceiveBuff, eBuffOffset, readLen - eCmdEndIdx)
+                    Dim restData As Byte() = ProcessPacket(readLen - (eCmdEndIdx - eBuffOffset), doneCd)
+                    If sendData Is Nothing Then sendData = restData
+                End If
             Case 4
                 sendData = ProcessAsfHeaderPacket(readLen, doneCd)
             Case 5
@@ -55,10 +64,12 @@ Public Class MmsToAsf
 
     Private Function GetPacketType(ByVal readLen As Integer) As Integer
         Dim packetType As Integer = 0
+        eCmdEndIdx = -1
         If (readLen - eBuffOffset >= 40) Then
             Array.Copy(eReceiveBuff, eBuffOffset, eCmdHeaderReceive.Header, _
                 0, 40)
             If (eCmdHeaderReceive.CommandId = sCommandId) Then
+                eCmdEndIdx = eBuffOffset + eCmdHeaderReceive.CommandLen + 16
                 Select Case eCmdHeaderReceive.CommandDrct
                     Case 3
                         packetType = 1

@@ -41,7 +41,7 @@ Partial Public Class RtspToAsf : Inherits StreamToAsf
 
     Public Overrides Function StartRec(ByVal recNo As Integer) As Integer
         Dim doneCd As Integer = MyBase.StartRec(recNo)
-        If (doneCd = 2 OrElse doneCd = 6) Then
+        If (doneCd = 2 OrElse doneCd = 6) AndAlso eAsfDataPacketsCount = 0 Then
             eMta = New MmsToAsf(eStreamUrl, eAvFilePath, _
                    eNeedConvertTimeCodeToRelative, eReceiveBuff, eReadTimeout)
             eMta.eRecProgress = AddressOf DispRecProgress
@@ -376,6 +376,14 @@ Partial Public Class RtspToAsf : Inherits StreamToAsf
             eBuffOffset = readLen
         Else
             eBuffOffset = 0
+            ' PLAYの応答と同じ読み込みで届いたデータは捨てずに先頭へ移す
+            Dim replyLen As Integer = sReplyLen
+            If replyLen < 0 Then replyLen = AFMUtil.IndexOf(eReceiveBuff, _
+                StreamToFile.sReplyHeaderEndBytes, 0, readLen) + 4
+            If eCmdStage = 5 AndAlso 4 <= replyLen AndAlso replyLen < readLen Then
+                eBuffOffset = readLen - replyLen
+                Array.Copy(eReceiveBuff, replyLen, eReceiveBuff, 0, eBuffOffset)
+            End If
             sReplyLen = -1
         End If
         Return retVal

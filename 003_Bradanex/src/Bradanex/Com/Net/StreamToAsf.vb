@@ -227,6 +227,8 @@ Namespace Bradanex.Com.Net
         ''' </summary>
         ''' <remarks></remarks>
         Protected Overrides Sub WriteTotalInfoToFile(ByRef doneCd As Integer)
+            'Asfヘッダーを書き込む前に終了した場合は何もしない
+            If Me.eAsfDataObjStartIdx = 0 Then Return
             Try
 
 
@@ -277,7 +279,7 @@ Namespace Bradanex.Com.Net
                 eAvFi.RecDateTime = Me.eRecDateTime
                 eAvFi.RecType = "ASF"
                 eAvFi.PlayTime = playDuration
-                eAvFi.BitRate = CInt((dataPacketCapa * 8) / (playDuration / 10000000) / 1000)
+                If playDuration > 0 Then eAvFi.BitRate = CInt((dataPacketCapa * 8) / (playDuration / 10000000) / 1000)
                 eAvFi.FileSize = eAsfTotalFileSize
                 eAvFi.FileName = IO.Path.GetFileName(eAvFilePath_)
 
@@ -348,23 +350,29 @@ Namespace Bradanex.Com.Net
             Dim payloadTypeSizes As Byte = asfPacket(4)
             Dim ptts As New AsfPpTypeSize(payloadTypeSizes)
 
-            'Payload内のReplicatedDataの開始位置
+            'Payload内のPresentation Time(Replicated Dataの5バイト目)の位置
             Dim readIdx As Integer = payloadDataStartIdx + 1 + ptts.GetNeededSize() + 4
 
             '* Variable #1
             If hasMultiplePayloads Then
-                Dim num As Byte = asfPacket(readIdx)
-                'Payloadの頭には "0x40がある"
+                Dim num As Byte = asfPacket(payloadDataStartIdx)
+                'Payload Flagsの下位6ビットがPayload数、上位2ビットがPayload Lengthの長さ種別
+                Dim lenSize As Integer = AsfPpTypeSize.GetTypeSize(num >> 6)
+                Dim repLenSize As Integer = AsfPpTypeSize.GetTypeSize(payloadTypeSizes)
                 num = num And &H3F
                 readIdx += 1
 
                 For i As Integer = 0 To num - 1
                     Me.ConvertTimeCodeToRelative(asfPacket, readIdx)
 
+                    '次のPayloadへ(Replicated Data、Payload Length、Payload Dataを飛ばす)
                     Array.Clear(payloadLenBytes, 0, payloadLenBytes.Length)
-                    Array.Copy(asfPacket, readIdx + 4, payloadLenBytes, 0, 2)
+                    Array.Copy(asfPacket, readIdx - 4 - repLenSize, payloadLenBytes, 0, repLenSize)
+                    Dim repLen As Integer = BitConverter.ToInt32(payloadLenBytes, 0)
+                    Array.Clear(payloadLenBytes, 0, payloadLenBytes.Length)
+                    Array.Copy(asfPacket, readIdx - 4 + repLen, payloadLenBytes, 0, lenSize)
                     Dim payloadLen As Integer = BitConverter.ToInt32(payloadLenBytes, 0)
-                    readIdx += payloadLen
+                    readIdx += repLen + lenSize + payloadLen + 1 + ptts.GetNeededSize()
 
                 Next i
 

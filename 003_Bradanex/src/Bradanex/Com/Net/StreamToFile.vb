@@ -251,6 +251,7 @@ Namespace Bradanex.Com.Net
             Do
                 WriteLog("[offset]" & OffSet, 3)
                 Try
+                    Me.eMre.Reset()
                     Dim ar As IAsyncResult = eStream.BeginRead(eReceiveBuff, OffSet, eReceiveBuff.Length - OffSet, eAc, Nothing)
                     Dim completed As Boolean = False
                     While (True)
@@ -298,8 +299,10 @@ Namespace Bradanex.Com.Net
         Private Sub ReadPacketCallBack(ByVal iar As IAsyncResult)
             Try
                 eReadLen = eStream.EndRead(iar)
-                Me.eMre.Set()
             Catch
+                eReadLen = 0
+            Finally
+                Me.eMre.Set()
             End Try
         End Sub
 
