@@ -42,7 +42,7 @@ Public Class PlayListWindowTests
     Private Function OpenByTree(ByVal name As String) As CNChildForm
         pf.eTvw_Stations.SelectedNode = Node(name)
         Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).First(Function(f) f.Text = name)
-        WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue)
+        TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue)
         Return cf
     End Function
 
@@ -55,43 +55,8 @@ Public Class PlayListWindowTests
         Application.DoEvents()
     End Sub
 
-    Private Shared Sub WaitFor(ByVal cond As Func(Of Boolean))
-        Dim until As Date = Date.Now.AddSeconds(10)
-        Do Until cond() OrElse Date.Now > until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-    End Sub
-
     Private Shared Function Column(ByVal cf As CNChildForm, ByVal col As String) As String()
         Return cf.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(r) Convert.ToString(r.Cells(col).Value)).ToArray()
-    End Function
-
-    ''' <summary>
-    ''' Runs action and answers each modal box it opens with result, after fill has set up the
-    ''' program's dialog (its text box, calendar or list). Returns "caption:text" of each box.
-    ''' </summary>
-    Private Shared Function Answer(ByVal action As Action, Optional ByVal fill As Action(Of Form) = Nothing, Optional ByVal result As DialogResult = DialogResult.OK) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If f.Modal AndAlso seen.Add(f) Then
-                                        If fill IsNot Nothing Then fill(f)
-                                        Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                        texts.Add(f.Text & ":" & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
-                                        f.DialogResult = result
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            action()
-        Finally
-            tm.Stop()
-        End Try
-        Return texts
     End Function
 
     ' Job 1: the day's list from the station, the days around it, the cache file and reading it back.
@@ -109,7 +74,7 @@ Public Class PlayListWindowTests
             File.Delete(served(0))
             cf.eTsMi_Stn_PlayList_Next.PerformClick()
             Assert.Equal({"Bach", "Mozart"}, Column(cf, "作曲"))
-            Answer(Sub() cf.eTsMi_Stn_PlayList_Calendar.PerformClick(),
+            TestEnv.AnswerDialogs(DialogResult.OK, Sub() cf.eTsMi_Stn_PlayList_Calendar.PerformClick(),
                    Sub(f) CType(f, CNPlayListCalendarForm).MonthCalendar1.SelectionStart = today.AddDays(-1))
             Assert.Equal({"Haydn"}, Column(cf, "作曲"))
             cf.eTsMi_Stn_PlayList_Today.PerformClick()
@@ -144,7 +109,7 @@ Public Class PlayListWindowTests
             Dim repainted As New List(Of Rectangle)
             AddHandler cf.DataGridView1.Invalidated, Sub(s, e) repainted.Add(e.InvalidRect)
             cf.Minute = -1
-            WaitFor(Function() rows(1).DefaultCellStyle.BackColor = CNInit.Disp_PlayListPlyColorB)
+            TestEnv.WaitFor(Function() rows(1).DefaultCellStyle.BackColor = CNInit.Disp_PlayListPlyColorB)
             Assert.Equal(CNInit.Disp_PlayListPlyColorB, rows(1).DefaultCellStyle.BackColor)
             Assert.NotEqual(CNInit.Disp_PlayListPlyColorB, rows(0).DefaultCellStyle.BackColor)
             ' ... and both rows are painted again.
@@ -204,19 +169,19 @@ Public Class PlayListWindowTests
         Serve(name, New Date(2024, 1, 5), "@http://127.0.0.1:9/reg.mp3" & vbTab & "2" & vbTab & "Reg info", "10:00|Elgar|Enigma|P1")
         Dim url As String = WebServer.BaseUrl & "tsv/" & name & "_20240105.txt"
         Try
-            Answer(Sub() pf.eTsMi_Stn_Reg.PerformClick(), Sub(f) CType(f, CNRegPlayListForm).eTbx_PlayListUrl.Text = url)
+            TestEnv.AnswerDialogs(DialogResult.OK, Sub() pf.eTsMi_Stn_Reg.PerformClick(), Sub(f) CType(f, CNRegPlayListForm).eTbx_PlayListUrl.Text = url)
             Assert.Contains(name, pf.eTvw_Stations.Nodes(1).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
             Dim entry As XmlElement = CType(CNOpe.XmlDoc.DocumentElement.SelectSingleNode("playlist[@name='" & name & "']"), XmlElement)
             Assert.Equal(WebServer.BaseUrl & "tsv/", entry("url").InnerText)
             Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).Single(Function(f) f.Text = name)
-            WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue)
+            TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue)
             Assert.Equal(New Date(2024, 1, 5), cf.Ope.PlayListDTimeJpn)
             Assert.Equal({"Elgar"}, Column(cf, "作曲"))
             Assert.Equal("@http://127.0.0.1:9/reg.mp3", cf.Ope.Station.StreamUrl)
             Assert.Equal(2, cf.Ope.Station.TimeDiff)
             Assert.StartsWith("Reg info", cf.Ope.Station.DispInfo)
 
-            Assert.Equal({"CastaNet:削除してよろしいですか？"}, Answer(Sub() TreeMenu(name, pf.eTsMi_Tvw_Stations_Del), result:=DialogResult.Yes))
+            Assert.Equal({"CastaNet:削除してよろしいですか？"}, TestEnv.AnswerDialogs(DialogResult.Yes, Sub() TreeMenu(name, pf.eTsMi_Tvw_Stations_Del)))
             Assert.Null(Node(name))
             Assert.DoesNotContain(cf, pf.MdiChildren)
             Assert.Null(CNOpe.XmlDoc.DocumentElement.SelectSingleNode("playlist[@name='" & name & "']"))
@@ -244,7 +209,7 @@ Public Class PlayListWindowTests
                 TestEnv.CallPrivate(cf, "DataGridView1_CellContentClick", cf.DataGridView1, New DataGridViewCellEventArgs(rsv, r))
             Next
             Dim listed As New List(Of String)
-            Answer(Sub() pf.eTsMi_Rsv_List.PerformClick(),
+            TestEnv.AnswerDialogs(DialogResult.OK, Sub() pf.eTsMi_Rsv_List.PerformClick(),
                    Sub(f)
                        Dim grid As DataGridView = CType(f, CNRsvListForm).DataGridView1
                        For Each row As DataGridViewRow In grid.Rows
@@ -275,7 +240,7 @@ Public Class PlayListWindowTests
         ff.eChk_DistBigAndSmall.Checked = distinguish
         ff.eChk_DistHanAndZen.Checked = distinguish
         Dim cf As CNChildForm = CType(pf.ActiveMdiChild, CNChildForm)
-        Dim boxes As List(Of String) = Answer(Sub() ff.eBtn_Find.PerformClick())
+        Dim boxes As List(Of String) = TestEnv.AnswerDialogs(DialogResult.OK, Sub() ff.eBtn_Find.PerformClick())
         Return If(boxes.Count > 0, boxes(0), CStr(cf.DataGridView1.SelectedRows(0).Cells("曲名").Value))
     End Function
 
@@ -319,7 +284,7 @@ Public Class PlayListWindowTests
     <Fact>
     Public Sub RegistrationRefusesAUrlWithoutADate()
         Dim before As Integer = pf.eTvw_Stations.Nodes(1).Nodes.Count
-        Dim boxes As List(Of String) = Answer(Sub() pf.eTsMi_Stn_Reg.PerformClick(),
+        Dim boxes As List(Of String) = TestEnv.AnswerDialogs(DialogResult.OK, Sub() pf.eTsMi_Stn_Reg.PerformClick(),
                                               Sub(f) If TypeOf f Is CNRegPlayListForm Then CType(f, CNRegPlayListForm).eTbx_PlayListUrl.Text = WebServer.BaseUrl & "tsv/plain.txt")
         Assert.Equal({"番組表登録:", "エラー:URLが不正です。"}, boxes)
         Assert.Equal(before, pf.eTvw_Stations.Nodes(1).Nodes.Count)

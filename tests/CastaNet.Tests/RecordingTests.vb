@@ -52,10 +52,7 @@ Public Class RecordingTests
             Thread.Sleep(stopAfterMs)
             afm.StopRec()
         End If
-        Dim limit As DateTime = Now.AddSeconds(30)
-        While Now < limit AndAlso r.DoneCds.Count = 0
-            Thread.Sleep(20)
-        End While
+        TestEnv.WaitFor(Function() r.DoneCds.Count > 0, 30)
         Thread.Sleep(200)
         Return r
     End Function
@@ -137,12 +134,8 @@ Public Class RecordingTests
         Dim infos As New List(Of AFMFileInfo)
         AddHandler rsvRec.SentAvFileInfoEvent, Sub(avFi) infos.Add(avFi)
         Assert.True(rsvRec.StartRec())
-        Dim limit As DateTime = Now.AddSeconds(30)
-        While Now < limit AndAlso CStr(rsvRec.GetType().GetField("eBtnCell", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(rsvRec).Value) <> "終了"
-            Application.DoEvents()
-            Thread.Sleep(20)
-        End While
         Dim row As DataGridViewRow = rrf.DataGridView1.Rows(index)
+        TestEnv.WaitFor(Function() CStr(row.Cells("開始・停止").Value) = "終了", 30)
         Assert.Equal("終了", CStr(row.Cells("開始・停止").Value))
         Assert.Equal(CStr(CNUtil.GetRecDoneInfo(0)(0)), CStr(row.Cells("進捗").Value))
         Dim fi As AFMFileInfo = infos.Single()

@@ -26,11 +26,7 @@ Public Class StationPlugInTests
                 node.Tag = dTimeJpn
                 TestEnv.CallPrivate(pf, "OpenChildForm", node)
                 Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).First(Function(f) f.Ope.Station.DispName = dispName)
-                Dim deadline As Date = Date.Now.AddSeconds(20)
-                Do While cf.Ope.PlayListDTimeJpn = Date.MinValue AndAlso Date.Now < deadline
-                    Application.DoEvents()
-                    Threading.Thread.Sleep(10)
-                Loop
+                TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue, 20)
                 For Each r As DataGridViewRow In cf.DataGridView1.Rows
                     If r.IsNewRow Then Continue For
                     Dim cells As IEnumerable(Of String) = {"作曲", "曲名", "演奏", "CD", "CD_URL"}.Select(

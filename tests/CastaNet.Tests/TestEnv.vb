@@ -40,21 +40,22 @@ Public Module TestEnv
     End Function
 
     ''' <summary>
-    ''' Answers the modal boxes (MessageBox or dialog forms) that the program opens while action
-    ''' runs: a timer on the UI thread closes each new one with the given result. Returns the
-    ''' caption and control texts of each.
+    ''' Runs action and answers each modal box it opens (MessageBox or dialog form) with result,
+    ''' after fill, when given, has set up the program's dialog (its text box, calendar or list).
+    ''' A timer on the UI thread does it. Returns "caption:text" of each box (text is empty but
+    ''' for message boxes).
     ''' </summary>
-    Public Function AnswerDialogs(ByVal result As DialogResult, ByVal action As Action) As List(Of String)
+    Public Function AnswerDialogs(ByVal result As DialogResult, ByVal action As Action, Optional ByVal fill As Action(Of Form) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
-        Dim before As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim tm As New Timer With {.Interval = 100}
+        Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
+        Dim tm As New Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If Not before.Contains(f) AndAlso f.Modal Then
+                                    If f.Modal AndAlso seen.Add(f) Then
+                                        If fill IsNot Nothing Then fill(f)
                                         ' Mono's MessageBox paints its text, which it keeps in a private field.
-                                        Dim msg As Reflection.FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
-                                        texts.Add(f.Text & ":" & If(msg IsNot Nothing, CStr(msg.GetValue(f)), String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text))))
-                                        before.Add(f)
+                                        Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
+                                        texts.Add(f.Text & ":" & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
                                         f.DialogResult = result
                                     End If
                                 Next
@@ -67,6 +68,15 @@ Public Module TestEnv
         End Try
         Return texts
     End Function
+
+    ''' <summary>Pumps the UI thread's messages until cond holds or seconds have passed.</summary>
+    Public Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 10)
+        Dim until As Date = Date.Now.AddSeconds(seconds)
+        Do Until cond() OrElse Date.Now > until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
 
     ''' <summary>Calls a private member of the program, as its own event handlers do.</summary>
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
