@@ -431,10 +431,11 @@ Public Class CNRecListForm
         Dim row As DataGridViewRow = DataGridView1.SelectedRows(0)
         Dim recTag As XmlElement = CType(row.Cells("<rec>タグ").Value, XmlElement)
         Dim avlTag As XmlElement = CType(recTag.GetElementsByTagName("available")(0), XmlElement)
-        ' Only the flag changes, and the file stays. Removing the bound grid row also drops its
-        ' DataRow, so CloseOpe no longer writes its notes.
+        ' Only the flag changes, and the file stays. Deleting the row's bound item also drops its
+        ' DataRow, so CloseOpe no longer writes its notes (Mono's Rows.Remove on a bound grid hides
+        ' another row and keeps this one).
         avlTag.InnerText = "False"
-        DataGridView1.Rows.Remove(row)
+        CType(row.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub EraseRow()
@@ -474,7 +475,7 @@ Public Class CNRecListForm
         ' RemoveChild needs <rec> to be a direct child of the root. The load step finds <rec> at
         ' any depth.
         domRoot.RemoveChild(recTag)
-        DataGridView1.Rows.Remove(row)
+        CType(row.DataBoundItem, DataRowView).Delete()
     End Sub
 
     Private Sub CloseOpe()
