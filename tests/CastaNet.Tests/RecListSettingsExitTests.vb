@@ -33,28 +33,6 @@ Public Class RecListSettingsExitTests
         Return texts
     End Function
 
-    ''' <summary>As TestEnv.AnswerDialogs, but the boxes get the given answers in turn.</summary>
-    Private Shared Function AnswerInTurn(ByVal action As Action, ParamArray results As DialogResult()) As List(Of String)
-        Dim texts As New List(Of String)
-        Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
-        Dim tm As New Timer With {.Interval = 50}
-        AddHandler tm.Tick, Sub()
-                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If f.Modal AndAlso seen.Add(f) Then
-                                        texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
-                                        f.DialogResult = results(texts.Count - 1)
-                                    End If
-                                Next
-                            End Sub
-        tm.Start()
-        Try
-            action()
-        Finally
-            tm.Stop()
-        End Try
-        Return texts
-    End Function
-
     ''' <summary>Fills Mono's save dialog: types the name and presses Save. Other boxes are left as they are.</summary>
     Private Shared Function SaveAs(ByVal file As String) As Action(Of Form)
         Return Sub(f)
@@ -500,11 +478,11 @@ Public Class RecListSettingsExitTests
         Dim closing As Func(Of DialogResult(), String) =
             Function(answers)
                 Dim e As New FormClosingEventArgs(CloseReason.UserClosing, False)
-                Dim boxes As List(Of String) = AnswerInTurn(Sub() TestEnv.CallPrivate(pf, "CNParentForm_FormClosing", pf, e), answers)
+                Dim boxes As List(Of String) = TestEnv.AnswerDialogs(answers, Sub() TestEnv.CallPrivate(pf, "CNParentForm_FormClosing", pf, e))
                 Return String.Join("|", {e.Cancel.ToString()}.Concat(boxes))
             End Function
-        Const RecQ As String = "|すべての録音を中止してCastaNetを終了してよろしいですか？"
-        Const RsvQ As String = "|予約録音を中止してCastaNetを終了してよろしいですか？"
+        Const RecQ As String = "|CastaNet:すべての録音を中止してCastaNetを終了してよろしいですか？"
+        Const RsvQ As String = "|CastaNet:予約録音を中止してCastaNetを終了してよろしいですか？"
         Dim stopped As Func(Of AvFileMaker, Boolean) = Function(afm) CBool(GetType(AvFileMaker).GetField("eUserStop", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(afm))
         pf.eTsMi_Rec_RsvRec.PerformClick()
         Dim rrf As CNRsvRecForm = Application.OpenForms.OfType(Of CNRsvRecForm).Single()

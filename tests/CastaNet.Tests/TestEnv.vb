@@ -46,6 +46,11 @@ Public Module TestEnv
     ''' for message boxes).
     ''' </summary>
     Public Function AnswerDialogs(ByVal result As DialogResult, ByVal action As Action, Optional ByVal fill As Action(Of Form) = Nothing) As List(Of String)
+        Return AnswerDialogs({result}, action, fill)
+    End Function
+
+    ''' <summary>As above, but the boxes get the given answers in turn (the last one for any more).</summary>
+    Public Function AnswerDialogs(ByVal results As DialogResult(), ByVal action As Action, Optional ByVal fill As Action(Of Form) = Nothing) As List(Of String)
         Dim texts As New List(Of String)
         Dim seen As New HashSet(Of Form)(Application.OpenForms.Cast(Of Form))
         Dim tm As New Timer With {.Interval = 50}
@@ -56,7 +61,7 @@ Public Module TestEnv
                                         ' Mono's MessageBox paints its text, which it keeps in a private field.
                                         Dim msg As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic)
                                         texts.Add(f.Text & ":" & If(msg IsNot Nothing, CStr(msg.GetValue(f)), ""))
-                                        f.DialogResult = result
+                                        f.DialogResult = results(Math.Min(texts.Count, results.Length) - 1)
                                     End If
                                 Next
                             End Sub
