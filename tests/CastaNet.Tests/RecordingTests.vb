@@ -123,29 +123,36 @@ Public Class RecordingTests
     <Fact>
     Public Sub ReservationStartsAndStopsByItselfAndHandsOnItsFile()
         Dim pf As CNParentForm = TestEnv.StartProgram()
-        TestEnv.CallPrivate(pf, "RsvRec")
-        Dim rrf As CNRsvRecForm = CType(pf.GetType().GetField("eRrf", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pf), CNRsvRecForm)
-        Dim url As String = eSt.HttpUrl("rsv.m3u")
-        ' As CNRsvRecForm's 追加 adds a reservation, with times a few seconds ahead.
-        Dim startTime As DateTime = Now.AddSeconds(1), endTime As DateTime = Now.AddSeconds(4)
-        Dim rsvRec As New CNRsvRec(rrf.DataGridView1.Rows.Count, url, startTime, endTime, False)
-        Dim index As Integer = rrf.DataGridView1.Rows.Add(0, "停止", startTime, endTime, "予約局", "予約内容", "待機中...", url, False, rsvRec)
-        rsvRec.Row = rrf.DataGridView1.Rows(index)
-        Dim infos As New List(Of AFMFileInfo)
-        AddHandler rsvRec.SentAvFileInfoEvent, Sub(avFi) infos.Add(avFi)
-        Assert.True(rsvRec.StartRec())
-        Dim row As DataGridViewRow = rrf.DataGridView1.Rows(index)
-        TestEnv.WaitFor(Function() CStr(row.Cells("開始・停止").Value) = "終了", 30)
-        Assert.Equal("終了", CStr(row.Cells("開始・停止").Value))
+        pf.eTsMi_Rec_RsvRec.PerformClick()
+        Dim rrf As CNRsvRecForm = Application.OpenForms.OfType(Of CNRsvRecForm).Single()
+        ' As a user fills in 録音予約: from this minute to the earliest end 追加 accepts, the
+        ' minute after the next one.
+        Dim endTime As DateTime = Now.Date.AddHours(Now.Hour).AddMinutes(Now.Minute + 2)
+        TestEnv.CallPrivate(rrf, "SetDateControl", Now)
+        rrf.eTbx_Rec_End_D.Text = endTime.ToString("yyyy/MM/dd")
+        rrf.eCmb_Rec_End_H.Text = endTime.ToString("HH")
+        rrf.eCmb_Rec_End_M.Text = endTime.ToString("mm")
+        ' A station picked from the list, its address then typed over.
+        rrf.eCmb_Station.SelectedIndex = 0
+        Dim station As String = rrf.eCmb_Station.Text
+        rrf.eTbx_StreamUrl.Text = eSt.HttpUrl("rsv.m3u")
+        rrf.eTbx_Contents.Text = "予約内容"
+        Assert.Empty(TestEnv.AnswerDialogs(DialogResult.OK, Sub() rrf.eBtn_Rec_Add.PerformClick()))
+        Dim row As DataGridViewRow = rrf.DataGridView1.Rows(rrf.DataGridView1.Rows.Count - 1)
+        Assert.Equal(station, CStr(row.Cells("放送局").Value))
+        ' It records at once, since its start is past, and ends by itself at the end time.
+        TestEnv.WaitFor(Function() CStr(row.Cells("進捗").Value).StartsWith(" 00:00:0"), 10)
+        TestEnv.WaitFor(Function() CStr(row.Cells("開始・停止").Value) = "終了", 150)
+        Assert.True(Now >= endTime)
         Assert.Equal(CStr(CNUtil.GetRecDoneInfo(0)(0)), CStr(row.Cells("進捗").Value))
-        Dim fi As AFMFileInfo = infos.Single()
-        Assert.Equal("予約局", fi.StationName)
-        Assert.Equal("予約内容", fi.Contents)
-        Assert.True(File.Exists(Path.Combine(TestEnv.AudioDir, fi.FileName)))
-        ' The recording is over: nothing more is written after the end time.
-        Dim size As Long = New FileInfo(Path.Combine(TestEnv.AudioDir, fi.FileName)).Length
-        Assert.Equal(fi.FileSize, size)
-        rrf.DataGridView1.Rows.RemoveAt(index)
+        ' Its file is in the audio folder and in the parent's record catalogue.
+        TestEnv.WaitFor(Function() False, 1)
+        Dim dom As Xml.XmlDocument = CType(pf.GetType().GetField("eDom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pf), Xml.XmlDocument)
+        Dim rec As Xml.XmlElement = CType(dom.DocumentElement.LastChild, Xml.XmlElement)
+        Assert.Equal(station, rec("station").InnerText)
+        Assert.Equal("予約内容", rec("contents").InnerText)
+        Assert.Equal(New FileInfo(Path.Combine(TestEnv.AudioDir, rec("filename").InnerText)).Length, CLng(rec("filesize").InnerText))
+        rrf.DataGridView1.Rows.Remove(row)
         rrf.Hide()
     End Sub
 End Class

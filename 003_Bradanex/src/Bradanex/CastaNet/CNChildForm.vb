@@ -44,6 +44,9 @@ Public Class CNChildForm
         eOpe = New CNOpe(station, Me.DataTable1)
         AddHandler eOpe.ShowMessageToStatusBarEvent, AddressOf ShowMessageToStatusBar
         DataGridView1.Tag = New CNPlayListInfo()
+        ' Mono sizes a ToolStripTextBox by its text and keeps the hosted TextBox 1 px wide, so the
+        ' recording progress text never shows; this keeps the designer's width of 320.
+        eTspTbx_Rec_Progress.TextBox.MinimumSize = New Size(320, 0)
     End Sub
 #End Region
 

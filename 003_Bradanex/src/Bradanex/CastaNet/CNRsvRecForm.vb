@@ -292,10 +292,14 @@ Public Class CNRsvRecForm
             Dim rsvRec As New CNRsvRec(rsvRecNo, streamUrl, startDTime, endDTime, mmsPri)
 
             ' DataGridView1 に行を追加
-            Dim index As Integer = _
-                Me.DataGridView1.Rows.Add(rsvRecNo, BTN_STOP, _
+            ' The cells are filled before the row is added: Mono's Rows.Add(values) raises RowsAdded
+            ' (select → SelectionChanged, which refills the fields) while the row is still empty, and
+            ' clearing the station combo there throws in eCmb_Station_SelectedIndexChanged.
+            Dim newRow As DataGridViewRow = CType(Me.DataGridView1.RowTemplate.Clone(), DataGridViewRow)
+            newRow.CreateCells(Me.DataGridView1, rsvRecNo, BTN_STOP, _
                                           startDTime, endDTime, Me.eCmb_Station.Text, _
                                           Me.eTbx_Contents.Text, PROGRESS_WAIT_START, streamUrl, mmsPri, rsvRec)
+            Dim index As Integer = Me.DataGridView1.Rows.Add(newRow)
             ' The values added above follow column positions 0 to 9. The row starts as 停止 and
             ' 待機中... because StartRec is called right after. The reservation keeps a reference to
             ' its own row.
