@@ -490,7 +490,9 @@ Public Class RecListSettingsExitTests
         Dim cf As CNChildForm = Nothing
         Try
             Assert.Equal("False", closing({}))
-            ' A reservation is waiting: the form is shown with the question.
+            ' A reservation is waiting: the form is shown with the question. A station was picked
+            ' from the list before its row, of a station typed in, is added and selected.
+            rrf.eCmb_Station.SelectedIndex = 0
             rrf.DataGridView1.Rows.Add(0, "停止", Now.AddHours(1), Now.AddHours(2), "予約局", "", "待機中...", "http://127.0.0.1:9/r.mp3", False, Nothing)
             Assert.Equal("True" & RsvQ, closing({DialogResult.No}))
             Assert.True(rrf.Visible)

@@ -92,6 +92,8 @@ Public Class CNRsvRecForm
         Handles eCmb_Station.SelectedIndexChanged
 
         Dim selected As Object = DirectCast(sender, ComboBox).SelectedItem
+        ' Mono also clears the selection, and raises this, when Text is set to a name not in the list.
+        If selected Is Nothing Then Exit Sub
         ' ストリームURL 欄
         Me.eTbx_StreamUrl.Text = DirectCast(selected, StationUrl).Url
 
