@@ -67,7 +67,6 @@ Friend Class AsfSource
         Dim fit As Long = (d.Length - (hs + 50)) \ PacketSize
         If dataSize >= 50 Then fit = Math.Min(fit, (dataSize - 50) \ PacketSize)
         If count <= 0 OrElse count > fit Then count = fit
-        Dim multi As Integer = 0
         Dim noEc As Integer = 0
         Dim marker As Integer = 0
         For i As Integer = 0 To CInt(count) - 1
@@ -77,14 +76,12 @@ Friend Class AsfSource
             If pk(0) <> &H82 Then noEc += 1
             Dim o As Integer = If((pk(0) And &H80) <> 0, 1 + (pk(0) And &HF), 0)
             Dim ltf As Integer = pk(o)
-            If (ltf And 1) <> 0 Then multi += 1
             o += 2 + FieldSize(ltf >> 5) + FieldSize(ltf >> 1) + FieldSize(ltf >> 3)
             SendTimes.Add(Bytes.LE32(pk, o))
             If Bytes.IndexOf(pk, MmsMarker, 0, pk.Length) >= 0 Then marker += 1
         Next
         If Packets.Count = 0 Then Throw New IO.InvalidDataException(path & ": no data packets")
         If noEc > 0 Then Warnings.Add(noEc & " packet(s) do not start with error correction 0x82 (the recorder reads fixed offsets 3, 4, 5)")
-        If multi > 0 Then Warnings.Add(multi & " of " & Packets.Count & " packet(s) carry several payloads (the recorder reads their timestamps wrongly, RECORDING.md S2)")
         If marker > 0 Then Warnings.Add(marker & " packet(s) contain CE FA 0B B0, which the MMS recorder takes for a command")
         If Header.Length + 8 > 61440 Then Warnings.Add("the header is larger than the recorder's 61440-byte receive buffer")
         If PacketSize + 20 > 61440 Then Warnings.Add("the packets are larger than the recorder's 61440-byte receive buffer")

@@ -155,4 +155,69 @@ Public Class RecordingTests
         rrf.DataGridView1.Rows.Remove(row)
         rrf.Hide()
     End Sub
+
+    ' Record now in two playlist windows, as a user does: 録音を開始 in each, the grids scrolled
+    ' while they run, a No to the stop question keeps a recording going, and ファイル > 終了 with
+    ' Yes stops both, their rows reaching the open record list on the UI thread and their entries
+    ' the catalogue by the time it returns.
+    <Fact>
+    Public Sub RecordingInWindowsGoesOnAfterNoAndExitCataloguesEveryOne()
+        Dim pf As CNParentForm = TestEnv.StartProgram()
+        Dim ui As Integer = Thread.CurrentThread.ManagedThreadId
+        Dim windows As New List(Of CNChildForm)
+        Dim urls As New List(Of String)
+        Dim rowThreads As New Concurrent.ConcurrentQueue(Of Integer)
+        Try
+            For Each name As String In {"WQXR", "BartokRadio"}
+                Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name)
+                node.Tag = #3/5/2014 8:00:00 PM#
+                TestEnv.CallPrivate(pf, "OpenChildForm", node)
+                Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).Single(Function(f) f.Text = name)
+                TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue, 20)
+                urls.Add(cf.Ope.Station.StreamUrl)
+                cf.Ope.Station.StreamUrl = eSt.HttpUrl(name & ".m3u")
+                windows.Add(cf)
+            Next
+            pf.eTsMi_Rec_RecList.PerformClick()
+            Dim rl As CNRecListForm = pf.MdiChildren.OfType(Of CNRecListForm).Single()
+            AddHandler rl.DataTable1.TableNewRow, Sub() rowThreads.Enqueue(Thread.CurrentThread.ManagedThreadId)
+            For Each cf As CNChildForm In windows
+                cf.eTsMi_Rec_Start.PerformClick()
+                TestEnv.WaitFor(Function() cf.eTspTbx_Rec_Progress.Text.StartsWith(" 00:00:0"))
+            Next
+            ' The first grid scrolled down and up, as its scroll bar's arrows do, while the recorders
+            ' read: the UI must not freeze (if it does, the run is ended).
+            Dim g As DataGridView = windows(0).DataGridView1
+            windows(0).Height += g.ColumnHeadersHeight + g.Rows(0).Height + 30 - g.Height
+            Dim vsb As ScrollBar = CType(GetType(DataGridView).GetProperty("VerticalScrollBar", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(g), ScrollBar)
+            Dim scrolled As New ManualResetEvent(False)
+            Dim watchdog As New Thread(Sub() If Not scrolled.WaitOne(60000) Then Environment.FailFast("The UI froze while a grid scrolled during recordings."))
+            watchdog.IsBackground = True
+            watchdog.Start()
+            For i As Integer = 0 To 500
+                vsb.Value = If(i Mod 2 = 0, vsb.Minimum, vsb.Maximum - vsb.LargeChange + 1)
+                Application.DoEvents()
+            Next
+            scrolled.Set()
+            Assert.Equal({"録音停止:録音を停止してよろしいですか？"}, TestEnv.AnswerDialogs(DialogResult.No, Sub() windows(0).eTsMi_Rec_Start.PerformClick()))
+            Assert.StartsWith("録音を停止", windows(0).eTsMi_Rec_Start.Text)
+            Assert.True(windows(0).Afm.IsRecording)
+            Dim e As New FormClosingEventArgs(CloseReason.UserClosing, False)
+            TestEnv.AnswerDialogs(DialogResult.Yes, Sub() TestEnv.CallPrivate(pf, "CNParentForm_FormClosing", pf, e))
+            Assert.False(e.Cancel)
+            Assert.All(windows, Sub(w) Assert.False(w.Afm.IsRecording))
+            Dim dom As Xml.XmlDocument = CType(pf.GetType().GetField("eDom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pf), Xml.XmlDocument)
+            Dim recs As String() = dom.DocumentElement.ChildNodes.Cast(Of Xml.XmlElement).Reverse().Take(2).Select(Function(r) r("station").InnerText).ToArray()
+            Assert.Equal({"BartokRadio", "WQXR"}, recs.OrderBy(Function(x) x))
+            Assert.Equal({ui, ui}, rowThreads)
+        Finally
+            For i As Integer = 0 To windows.Count - 1
+                windows(i).Ope.Station.StreamUrl = urls(i)
+            Next
+            ' A window still recording asks before it closes.
+            TestEnv.AnswerDialogs(DialogResult.Yes, Sub() pf.MdiChildren.ToList().ForEach(Sub(f) f.Close()))
+            TestEnv.WaitFor(Function() windows.All(Function(w) w.Afm Is Nothing OrElse Not w.Afm.IsRecording))
+            For Each f As String In Directory.GetFiles(TestEnv.CacheDir, "*_201403*.txt") : File.Delete(f) : Next
+        End Try
+    End Sub
 End Class

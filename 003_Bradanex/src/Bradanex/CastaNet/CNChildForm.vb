@@ -630,6 +630,9 @@ Public Class CNChildForm
             Dim dlgRslt As DialogResult = MessageBox.Show("録音を停止してよろしいですか？", "録音停止", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If dlgRslt = DialogResult.Yes Then
                 cf.Afm.StopRec()
+            Else
+                ' The recording goes on, so the labels go back to 停止.
+                SetRecTsItmChangeDisp(cf)
             End If
         End If
     End Sub
@@ -719,8 +722,8 @@ Public Class CNChildForm
         End If
         Dim v As Object = cf.DataGridView1.Rows(rowIndex).Cells("CD_URL").Value
         Dim url As String = TryCast(v, String)
-        ' TryCast also yields Nothing for DBNull, so an empty cell lands here.
-        If url Is Nothing Then
+        ' TryCast yields Nothing for DBNull, and a station may hand "" for no link: both land here.
+        If String.IsNullOrEmpty(url) Then
             cf.ShowMessageToStatusBar("URLが設定されていません")
         Else
             ' Quotes are removed and the whole URL is wrapped in quotes, so it reaches the reader

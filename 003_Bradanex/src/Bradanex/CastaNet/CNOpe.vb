@@ -153,7 +153,9 @@ Namespace Bradanex.CastaNet
         Public Shared Function SetAndSaveStationInit(ByVal iniFileName As String, ByVal station As ICNStation) As CNSaveStationInit
 
             ' CNStationInit is shared state. Its values are copied into the save instance and then
-            ' reset to defaults, so the next station does not inherit them.
+            ' reset to defaults, so the next station does not inherit them. They are reset first too,
+            ' since closing a station window (SaveFormInfo) leaves that station's values there.
+            CNStationInit.RestoreDefaultValues()
             CNStationInit.Initialize(iniFileName)
             IniSetter.ReadInitVals()
 
@@ -321,9 +323,9 @@ Namespace Bradanex.CastaNet
                         End If
                         Dim st As String = sArr(i)
                         If st IsNot Nothing Then
-                            ' Line breaks inside a field become Chr(7) so each entry stays on one
-                            ' line; GetLocalCache turns them back.
-                            st = st.Replace(Environment.NewLine, Chr(7))
+                            ' Line breaks inside a field (CRLF, CR or LF) become Chr(7) so each
+                            ' entry stays on one line; GetLocalCache turns them back.
+                            st = st.Replace(vbCrLf, Chr(7)).Replace(vbCr, Chr(7)).Replace(vbLf, Chr(7))
                         End If
                         sb.Append(st)
                     Next
@@ -679,6 +681,9 @@ Namespace Bradanex.CastaNet
                     ret.Add(sArr)
                 End While
             Catch ex As Exception
+            Finally
+                ' Closed here, so SaveLocalCache can write the file again.
+                reader.Close()
             End Try
             Return ret
 

@@ -363,7 +363,6 @@ Public Class CNParentForm
                 ' "停止".
                 If pcf.eTsMi_Rec_Start.Text.IndexOf("停止") >= 0 Then
                     pCfc.Add(pcf)
-                    Exit For
                 End If
             End If
         Next
@@ -376,6 +375,11 @@ Public Class CNParentForm
                 For Each cf As CNChildForm In pCfc
                     cf.Afm.StopRec()
                 Next
+                ' Waits, pumping messages, until every recorder has handed on its file info, so the
+                ' catalogue saved at FormClosed holds it.
+                Do While pCfc.Exists(Function(cf) cf.Afm.IsRecording)
+                    Application.DoEvents()
+                Loop
             Else
                 cancel = True
             End If
@@ -526,6 +530,12 @@ Public Class CNParentForm
     ''' Appends one recording entry to the record catalogue.
     ''' </summary>
     Private Sub AddAvFiToRecCatalogDom(ByVal avFi As AFMFileInfo)
+        ' Recorders hand their file info on from their own threads: the catalogue and the record
+        ' list are worked on the UI thread.
+        If InvokeRequired Then
+            Invoke(New Action(Of AFMFileInfo)(AddressOf AddAvFiToRecCatalogDom), avFi)
+            Exit Sub
+        End If
         ' Child order is fixed here, and the date uses the display format from settings.
         Dim xe_Dt As XmlElement = eDom.CreateElement("datetime")
         xe_Dt.InnerText = avFi.RecDateTime.ToString(CNInit.Disp_RecListDateFormat)

@@ -95,6 +95,15 @@ Namespace Bradanex.Com.Net
             End SyncLock
         End Sub
 
+        ''' <summary>
+        ''' 録音スレッドが動いている間(ファイル情報とRecDoneEventを通知し終えるまで)True
+        ''' </summary>
+        Public ReadOnly Property IsRecording() As Boolean
+            Get
+                Return Me.eThread IsNot Nothing AndAlso Me.eThread.IsAlive
+            End Get
+        End Property
+
         '-----------------------------------------------------------------------------
         '* 録音スレッド
         Private Sub DoRec()

@@ -183,7 +183,6 @@ Namespace Bradanex.Com.Net
             Dim doneCd As Integer = -1       '処理終了コード -1:未終了 0:正常終了 1:ユーザー停止 2:通信異常 3:録音ファイル作成失敗
             Dim readLen As Integer = -1      '読み込んだ「長さ」
             While True
-                System.Windows.Forms.Application.DoEvents()
                 If Me.eUserStop Then
                     doneCd = 0
                 End If
@@ -255,7 +254,9 @@ Namespace Bradanex.Com.Net
                     Dim ar As IAsyncResult = eStream.BeginRead(eReceiveBuff, OffSet, eReceiveBuff.Length - OffSet, eAc, Nothing)
                     Dim completed As Boolean = False
                     While (True)
-                        System.Windows.Forms.Application.DoEvents()
+                        ' This runs on the recorder's own thread: a short wait, not the UI's messages
+                        ' (under Mono, DoEvents here takes X events the UI thread waits for).
+                        ar.AsyncWaitHandle.WaitOne(100)
                         If (ar.IsCompleted) Then
                             completed = True
                             Exit While
