@@ -351,24 +351,28 @@ Public Class RecListSettingsExitTests
     End Sub
 
     ' Job 3: a click in the CD column starts the site reader with the row's link; a row without a
-    ' link only says so in the status bar.
+    ' link (WQXR's page gives it "") only says so in the status bar.
     <Fact>
     Public Sub CdColumnClickStartsTheSiteReaderWithTheLink()
         CloseAll()
         Dim reader As String = CNInit.Apl_SiteReader
-        Dim cache As String = Nothing
+        Dim cache As String = Path.Combine(TestEnv.CacheDir, "Wqxr_20140305.txt")
         Dim out As String = Path.Combine(TestEnv.WorkDir, "reader.txt")
         Dim script As String = Path.Combine(TestEnv.WorkDir, "reader.sh")
         File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$@"" >> '" & out & "'" & vbLf)
         Process.Start("chmod", "+x '" & script & "'").WaitForExit()
         Try
             CNInit.Apl_SiteReader = script
-            Dim cf As CNChildForm = OpenWqxr(cache)
+            Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "WQXR")
+            node.Tag = #3/5/2014 8:00:00 PM#
+            TestEnv.CallPrivate(pf, "OpenChildForm", node)
+            Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).Single()
+            TestEnv.WaitFor(Function() cf.DataGridView1.Rows.Count = 2)
             Dim cd As Integer = cf.DataGridView1.Columns("CD").Index
             TestEnv.CallPrivate(cf, "DataGridView1_CellContentClick", cf.DataGridView1, New DataGridViewCellEventArgs(cd, 0))
             TestEnv.WaitFor(Function() File.Exists(out))
             Threading.Thread.Sleep(200)
-            Assert.Equal({"http://127.0.0.1:9/cd?id=1"}, File.ReadAllLines(out))
+            Assert.Equal({"http://www.example.com/cd/426315"}, File.ReadAllLines(out))
             TestEnv.CallPrivate(cf, "DataGridView1_CellContentClick", cf.DataGridView1, New DataGridViewCellEventArgs(cd, 1))
             Assert.Equal("URLが設定されていません", cf.ToolStripStatusLabel1.Text)
             Threading.Thread.Sleep(300)

@@ -16,7 +16,7 @@ Public Class StationPlugInTests
     ''' rows as "local time|composer|title|performer|CD|CD link", then closes the window and removes
     ''' the cache file its closing writes. A box opened meanwhile (an exception) fails the test.
     ''' </summary>
-    Private Shared Function OpenDay(ByVal dispName As String, ByVal dTimeJpn As Date) As List(Of String)
+    Private Shared Function OpenDay(ByVal dispName As String, ByVal dTimeJpn As Date, Optional ByVal keepCache As Boolean = False) As List(Of String)
         Dim pf As CNParentForm = TestEnv.StartProgram()
         Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = dispName)
         Dim cacheBefore As String() = Directory.GetFiles(TestEnv.CacheDir)
@@ -37,7 +37,7 @@ Public Class StationPlugInTests
                 Application.DoEvents()
             End Sub)
         For Each f As String In Directory.GetFiles(TestEnv.CacheDir).Except(cacheBefore)
-            File.Delete(f)
+            If Not keepCache Then File.Delete(f)
         Next
         Assert.Empty(boxes)
         Return rows
@@ -56,6 +56,22 @@ Public Class StationPlugInTests
         Assert.Equal(New String() {
             "20:05|Esti hangverseny|Bartók: Concerto for Orchestra" & vbCrLf & "Budapest Festival Orchestra, Iván Fischer||聴く|/bartok/mp3/140305-2005.mp3",
             "21:30||Liszt: Les préludes|||" & NoValue}, rows)
+    End Sub
+
+    ' Closing the window writes the day to the cache; the next open reads it back with every row
+    ' whole (its two-line description too; an empty link comes back as ""), and closing that window
+    ' leaves the file as it was.
+    <Fact>
+    Public Sub BartokRadioDayComesBackWholeFromTheCache()
+        Dim web As List(Of String) = OpenDay("BartokRadio", #3/5/2014 12:00:00 PM#, True)
+        Dim cache As String = Path.Combine(TestEnv.CacheDir, "BartokRadio_20140305.txt")
+        Dim written As Byte() = File.ReadAllBytes(cache)
+        Try
+            Assert.Equal(web.Select(Function(r) r.Replace(vbCrLf, Environment.NewLine).Replace(NoValue, "")), OpenDay("BartokRadio", #3/5/2014 12:00:00 PM#, True))
+            Assert.Equal(written, File.ReadAllBytes(cache))
+        Finally
+            File.Delete(cache)
+        End Try
     End Sub
 
     <Fact>
