@@ -317,8 +317,8 @@ Public Class RecListSettingsExitTests
         End Try
     End Sub
 
-    ' Job 3: the station-info button pops up the info with its links; a click on a link starts it,
-    ' Esc hides it, and a station without info pops up nothing.
+    ' Job 3: the station-info button pops up the info, sized to it, with its links; a click on a
+    ' link starts it, Esc hides it, and a station without info pops up nothing.
     <Fact>
     Public Sub StationInfoPopsUpWithClickableLinks()
         CloseAll()
@@ -334,6 +334,12 @@ Public Class RecListSettingsExitTests
             cf.eTspBtn_Stn_Info.PerformClick()
             Assert.True(pf.ePnl_Popup.Visible)
             Assert.Equal(info, pf.eRtb_Popup.Text)
+            ' It is sized to its text: every line ends inside it, the last one above its bottom.
+            Dim rtb As RichTextBox = pf.eRtb_Popup
+            For i As Integer = 0 To rtb.Lines.Length - 1
+                Dim ends As Point = rtb.GetPositionFromCharIndex(rtb.GetFirstCharIndexFromLine(i) + rtb.Lines(i).Length)
+                Assert.True(ends.X <= rtb.ClientSize.Width AndAlso ends.Y + rtb.Font.Height <= rtb.ClientSize.Height, "line " & i & " ends at " & ends.ToString())
+            Next
             Assert.True(pf.eRtb_Popup.DetectUrls)
             TestEnv.CallPrivate(pf, "eRtb_Popup_LinkClicked", pf.eRtb_Popup, New LinkClickedEventArgs(script))
             TestEnv.WaitFor(Function() File.Exists(mark))

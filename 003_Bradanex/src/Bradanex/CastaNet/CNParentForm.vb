@@ -954,6 +954,15 @@ Public Class CNParentForm
         ePnl_Popup.Left = loc.X - 3
         ePnl_Popup.Top = loc.Y - 3
         ePnl_Popup.Visible = True
+        ' Mono's RichTextBox never raises ContentsResized and lays the text out only once shown, so
+        ' the handler is handed the laid-out extent here: the widest line's end and the last line's
+        ' bottom, each with the 3 pixels glyphs are drawn past them, and the panel's border.
+        Dim ext As Size = Size.Empty
+        For i As Integer = 0 To eRtb_Popup.Lines.Length - 1
+            Dim p As Point = eRtb_Popup.GetPositionFromCharIndex(eRtb_Popup.GetFirstCharIndexFromLine(i) + eRtb_Popup.Lines(i).Length)
+            ext = New Size(Math.Max(ext.Width, p.X + 3), p.Y + eRtb_Popup.Font.Height + 3)
+        Next
+        eRtb_Popup_ContentsResized(eRtb_Popup, New ContentsResizedEventArgs(New Rectangle(Point.Empty, ext + (ePnl_Popup.Size - ePnl_Popup.ClientSize))))
         eRtb_Popup.Focus()
     End Sub
 
