@@ -286,6 +286,42 @@ Public Class PlayListWindowTests
         End Try
     End Sub
 
+    ' 編集 > 検索 shows the find box again after 閉じる and after Esc, and find still works.
+    <Fact>
+    Public Sub FindBoxShowsAgainAfterItIsClosed()
+        Serve(Date.Today, "00:00|Bach|Air|P1|CD1|http://cd/1", "02:00|mozart|Sonata|P3|CD3|http://cd/3")
+        Try
+            OpenByTree(TestEnv.TsvName)
+            pf.eTsMi_Edit_Find.PerformClick()
+            Dim ff As CNFindForm = Application.OpenForms.OfType(Of CNFindForm).Single()
+            ff.eBtn_Close.PerformClick()
+            pf.eTsMi_Edit_Find.PerformClick()
+            Assert.Equal("IsViewable", MapState(ff))
+            TestEnv.CallPrivate(ff, "CNFindForm_KeyDown", ff, New KeyEventArgs(Keys.Escape))
+            pf.eTsMi_Edit_Find.PerformClick()
+            Assert.Equal("IsViewable", MapState(ff))
+            Assert.Equal("Sonata", Find("mozart"))
+        Finally
+            For Each ff As CNFindForm In Application.OpenForms.OfType(Of CNFindForm).ToList() : ff.eBtn_Close.PerformClick() : Next
+            CleanUp(TestEnv.TsvName)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The X map state of the form's window, read through Mono's X11 driver: IsViewable only when it
+    ''' and every window above it are mapped, that is, when it is on the screen. Form.Visible is True
+    ''' either way.
+    ''' </summary>
+    Private Shared Function MapState(ByVal f As Form) As String
+        Dim swf As Assembly = GetType(Form).Assembly
+        Dim x11 As Type = swf.GetType("System.Windows.Forms.XplatUIX11")
+        Dim hwnd As Object = swf.GetType("System.Windows.Forms.Hwnd").GetMethod("ObjectFromHandle").Invoke(Nothing, {f.Handle})
+        Dim win As Object = hwnd.GetType().GetField("whole_window", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(hwnd)
+        Dim args As Object() = {x11.GetField("DisplayHandle", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), win, Activator.CreateInstance(swf.GetType("System.Windows.Forms.XWindowAttributes"))}
+        x11.GetMethod("XGetWindowAttributes", BindingFlags.Static Or BindingFlags.NonPublic).Invoke(Nothing, args)
+        Return args(2).GetType().GetField("map_state", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(args(2)).ToString()
+    End Function
+
     ' Registration refuses a URL without "_" and a date, and adds nothing.
     <Fact>
     Public Sub RegistrationRefusesAUrlWithoutADate()

@@ -34,6 +34,9 @@ Public Module TestEnv
         CNOpe.SetInit()
         CNOpe.GetStationInstances()
         sParent = New CNParentForm()
+        ' The forms are never closed here. At exit Mono's finalizers would dispose them off the UI
+        ' thread, where unhooking an owned form (the find form) lays the parent out and fails.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Application.OpenForms.Cast(Of Form).ToList().ForEach(AddressOf GC.SuppressFinalize)
         sParent.Show()
         Application.DoEvents()
         Return sParent

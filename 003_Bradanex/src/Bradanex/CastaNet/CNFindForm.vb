@@ -85,7 +85,6 @@ Public Class CNFindForm
   End Sub
 
   Private Sub eBtn_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eBtn_Close.Click
-    Me.Owner = Nothing
     Me.Hide()
   End Sub
 
