@@ -170,10 +170,7 @@ Public Class PlayListWindowTests
         Serve(name, New Date(2024, 1, 5), "@http://127.0.0.1:9/reg.mp3" & vbTab & "2" & vbTab & "Reg info", "10:00|Elgar|Enigma|P1")
         Dim url As String = WebServer.BaseUrl & "tsv/" & name & "_20240105.txt"
         Try
-            Node("WQXR").Tag = #3/5/2014 8:00:00 PM#
-            TestEnv.CallPrivate(pf, "OpenChildForm", Node("WQXR"))
-            TestEnv.WaitFor(Function() pf.MdiChildren.OfType(Of CNChildForm).Single().Ope.PlayListDTimeJpn <> Date.MinValue)
-            pf.MdiChildren.Single().Close()
+            TestEnv.OpenStationDay("WQXR", #3/5/2014 8:00:00 PM#).Close()
             File.Delete(Path.Combine(TestEnv.CacheDir, "Wqxr_20140305.txt"))
             TestEnv.AnswerDialogs(DialogResult.OK, Sub() pf.eTsMi_Stn_Reg.PerformClick(), Sub(f) CType(f, CNRegPlayListForm).eTbx_PlayListUrl.Text = url)
             Assert.Contains(name, pf.eTvw_Stations.Nodes(1).Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))

@@ -369,11 +369,7 @@ Public Class RecListSettingsExitTests
         Process.Start("chmod", "+x '" & script & "'").WaitForExit()
         Try
             CNInit.Apl_SiteReader = script
-            Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = "WQXR")
-            node.Tag = #3/5/2014 8:00:00 PM#
-            TestEnv.CallPrivate(pf, "OpenChildForm", node)
-            Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).Single()
-            TestEnv.WaitFor(Function() cf.DataGridView1.Rows.Count = 2)
+            Dim cf As CNChildForm = TestEnv.OpenStationDay("WQXR", #3/5/2014 8:00:00 PM#)
             Dim cd As Integer = cf.DataGridView1.Columns("CD").Index
             TestEnv.CallPrivate(cf, "DataGridView1_CellContentClick", cf.DataGridView1, New DataGridViewCellEventArgs(cd, 0))
             TestEnv.WaitFor(Function() File.Exists(out))

@@ -169,11 +169,7 @@ Public Class RecordingTests
         Dim rowThreads As New Concurrent.ConcurrentQueue(Of Integer)
         Try
             For Each name As String In {"WQXR", "BartokRadio"}
-                Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = name)
-                node.Tag = #3/5/2014 8:00:00 PM#
-                TestEnv.CallPrivate(pf, "OpenChildForm", node)
-                Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).Single(Function(f) f.Text = name)
-                TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue, 20)
+                Dim cf As CNChildForm = TestEnv.OpenStationDay(name, #3/5/2014 8:00:00 PM#)
                 urls.Add(cf.Ope.Station.StreamUrl)
                 cf.Ope.Station.StreamUrl = eSt.HttpUrl(name & ".m3u")
                 windows.Add(cf)

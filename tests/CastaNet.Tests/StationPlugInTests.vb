@@ -10,23 +10,17 @@ Public Class StationPlugInTests
     Private Const NoValue As String = "(null)"
 
     ''' <summary>
-    ''' Opens the station's playlist window on the given Japan time as the program does when a date
-    ''' is asked for: the date rides on the tree node's Tag into OpenChildForm, whose Shown handler
-    ''' calls CNChildForm.SetPlayList(cf, date, True) and so CNOpe.SetPlayList. Returns the grid's
-    ''' rows as "local time|composer|title|performer|CD|CD link", then closes the window and removes
-    ''' the cache file its closing writes. A box opened meanwhile (an exception) fails the test.
+    ''' Opens the station's playlist window on the given Japan time (TestEnv.OpenStationDay). Returns
+    ''' the grid's rows as "local time|composer|title|performer|CD|CD link", then closes the window
+    ''' and, unless keepCache, removes the cache file its closing writes. A box opened meanwhile (an
+    ''' exception) fails the test.
     ''' </summary>
     Private Shared Function OpenDay(ByVal dispName As String, ByVal dTimeJpn As Date, Optional ByVal keepCache As Boolean = False) As List(Of String)
-        Dim pf As CNParentForm = TestEnv.StartProgram()
-        Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = dispName)
         Dim cacheBefore As String() = Directory.GetFiles(TestEnv.CacheDir)
         Dim rows As New List(Of String)
         Dim boxes As List(Of String) = TestEnv.AnswerDialogs(DialogResult.Cancel,
             Sub()
-                node.Tag = dTimeJpn
-                TestEnv.CallPrivate(pf, "OpenChildForm", node)
-                Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).First(Function(f) f.Ope.Station.DispName = dispName)
-                TestEnv.WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue, 20)
+                Dim cf As CNChildForm = TestEnv.OpenStationDay(dispName, dTimeJpn)
                 For Each r As DataGridViewRow In cf.DataGridView1.Rows
                     If r.IsNewRow Then Continue For
                     Dim cells As IEnumerable(Of String) = {"作曲", "曲名", "演奏", "CD", "CD_URL"}.Select(

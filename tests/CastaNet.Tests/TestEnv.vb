@@ -77,6 +77,21 @@ Public Module TestEnv
         Return texts
     End Function
 
+    ''' <summary>
+    ''' Opens the station's playlist window on the given Japan time as the program does when a date
+    ''' is asked for: the date rides on the tree node's Tag into OpenChildForm, whose Shown handler
+    ''' calls CNChildForm.SetPlayList(cf, date, True) and so CNOpe.SetPlayList. Waits for the list.
+    ''' </summary>
+    Public Function OpenStationDay(ByVal dispName As String, ByVal dTimeJpn As Date) As CNChildForm
+        Dim pf As CNParentForm = StartProgram()
+        Dim node As TreeNode = pf.eTvw_Stations.Nodes(0).Nodes.Cast(Of TreeNode).First(Function(n) n.Text = dispName)
+        node.Tag = dTimeJpn
+        CallPrivate(pf, "OpenChildForm", node)
+        Dim cf As CNChildForm = pf.MdiChildren.OfType(Of CNChildForm).First(Function(f) f.Ope.Station.DispName = dispName)
+        WaitFor(Function() cf.Ope.PlayListDTimeJpn <> Date.MinValue, 20)
+        Return cf
+    End Function
+
     ''' <summary>Pumps the UI thread's messages until cond holds or seconds have passed.</summary>
     Public Sub WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 10)
         Dim until As Date = Date.Now.AddSeconds(seconds)
