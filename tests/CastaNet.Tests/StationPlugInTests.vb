@@ -16,6 +16,7 @@ Public Class StationPlugInTests
     ''' exception) fails the test.
     ''' </summary>
     Private Shared Function OpenDay(ByVal dispName As String, ByVal dTimeJpn As Date, Optional ByVal keepCache As Boolean = False) As List(Of String)
+        TestEnv.StartProgram()
         Dim cacheBefore As String() = Directory.GetFiles(TestEnv.CacheDir)
         Dim rows As New List(Of String)
         Dim boxes As List(Of String) = TestEnv.AnswerDialogs(DialogResult.Cancel,
