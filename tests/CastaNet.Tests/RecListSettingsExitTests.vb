@@ -54,8 +54,7 @@ Public Class RecListSettingsExitTests
     End Function
 
     Private Function Rec(ByVal fileName As String) As XmlElement
-        Dim dom As XmlDocument = CType(GetType(CNParentForm).GetField("eDom", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(pf), XmlDocument)
-        Return CType(dom.DocumentElement.SelectSingleNode("rec[filename='" & fileName & "']"), XmlElement)
+        Return CType(TestEnv.RecCatalog(pf).DocumentElement.SelectSingleNode("rec[filename='" & fileName & "']"), XmlElement)
     End Function
 
     Private Function OpenRecList() As CNRecListForm

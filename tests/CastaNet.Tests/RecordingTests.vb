@@ -147,7 +147,7 @@ Public Class RecordingTests
         Assert.Equal(CStr(CNUtil.GetRecDoneInfo(0)(0)), CStr(row.Cells("進捗").Value))
         ' Its file is in the audio folder and in the parent's record catalogue.
         TestEnv.WaitFor(Function() False, 1)
-        Dim dom As Xml.XmlDocument = CType(pf.GetType().GetField("eDom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pf), Xml.XmlDocument)
+        Dim dom As Xml.XmlDocument = TestEnv.RecCatalog(pf)
         Dim rec As Xml.XmlElement = CType(dom.DocumentElement.LastChild, Xml.XmlElement)
         Assert.Equal(station, rec("station").InnerText)
         Assert.Equal("予約内容", rec("contents").InnerText)
@@ -202,7 +202,7 @@ Public Class RecordingTests
             TestEnv.AnswerDialogs(DialogResult.Yes, Sub() TestEnv.CallPrivate(pf, "CNParentForm_FormClosing", pf, e))
             Assert.False(e.Cancel)
             Assert.All(windows, Sub(w) Assert.False(w.Afm.IsRecording))
-            Dim dom As Xml.XmlDocument = CType(pf.GetType().GetField("eDom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(pf), Xml.XmlDocument)
+            Dim dom As Xml.XmlDocument = TestEnv.RecCatalog(pf)
             Dim recs As String() = dom.DocumentElement.ChildNodes.Cast(Of Xml.XmlElement).Reverse().Take(2).Select(Function(r) r("station").InnerText).ToArray()
             Assert.Equal({"BartokRadio", "WQXR"}, recs.OrderBy(Function(x) x))
             Assert.Equal({ui, ui}, rowThreads)

@@ -101,6 +101,11 @@ Public Module TestEnv
         Loop
     End Sub
 
+    ''' <summary>The parent's record catalogue (its private eDom), which FormClosed saves to RecCatalog.xml.</summary>
+    Public Function RecCatalog(ByVal pf As CNParentForm) As Xml.XmlDocument
+        Return CType(GetType(CNParentForm).GetField("eDom", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(pf), Xml.XmlDocument)
+    End Function
+
     ''' <summary>Calls a private member of the program, as its own event handlers do.</summary>
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
         Dim t As Type = If(TypeOf target Is Type, CType(target, Type), target.GetType())
