@@ -119,6 +119,8 @@ Public Class BartokRadio : Implements ICNStation
 
             '列を取得
             Dim cell08 As String = Util.ComUtil.GetSubstring(lineText, "<td valign=""top"">", "</td>", 0)
+            ' A row without the time cell (a header row) is passed over.
+            If cell08 Is Nothing Then Continue While
             ' The link is searched from offset 75 of the cell; a cell without one leaves the
             ' listen label empty and the link Nothing.
             Dim cell08hed As String = Util.ComUtil.GetSubstring(cell08, "<a href=""", """>", 75)
@@ -129,8 +131,8 @@ Public Class BartokRadio : Implements ICNStation
                 playOnDemand = "聴く"
             End If
 
-            '時刻取得して'.'を':'に変換
-            Dim time As String = Me.RemoveHTMLTags(cell08).Substring(0, 5).Replace("."c, ":"c).Trim()
+            '時刻取得して'.'を':'に変換 (5文字未満ならその全体)
+            Dim time As String = Strings.Left(Me.RemoveHTMLTags(cell08), 5).Replace("."c, ":"c).Trim()
             '番組表
             Dim cell12 As String = Util.ComUtil.GetSubstring(lineText, "</td>", "</td>", 0)
 

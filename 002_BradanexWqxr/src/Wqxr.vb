@@ -143,8 +143,8 @@ Public Class Wqxr : Implements ICNStation
                     Case 2 '作曲者
                         ' The composer is the text before the first "<br>"; the title is
                         ' everything from that "<br>" on, and the "<br>" itself is removed as
-                        ' a tag.
-                        Dim brIdx As Integer = selTune.IndexOf("<br>")
+                        ' a tag. With no "<br>" (or no cell) the whole cell is the title.
+                        Dim brIdx As Integer = Math.Max(selTune.IndexOf("<br>"), 0)
                         Dim selComp As String = selTune.Substring(0, brIdx)
                         selComp = RemoveHTMLTags(selComp).Trim
                         retValue(1) = selComp

@@ -46,7 +46,8 @@ Public Class StationPlugInTests
     <Fact>
     Public Sub BartokRadioPlayListShowsTheDaysProgrammes()
         ' 12:00 in Japan is 05:00 of the 5th in Budapest (TimeDiff -7): bartok/2014/03/05/140305-b.htm,
-        ' fetched in code page 1250 (ó, á, é are single bytes there).
+        ' fetched in code page 1250 (ó, á, é are single bytes there). Its header row has no time cell
+        ' and gives no row.
         Dim rows As List(Of String) = OpenDay("BartokRadio", #3/5/2014 12:00:00 PM#)
         Assert.Equal(New String() {
             "20:05|Esti hangverseny|Bartók: Concerto for Orchestra" & vbCrLf & "Budapest Festival Orchestra, Iván Fischer||聴く|/bartok/mp3/140305-2005.mp3",
@@ -71,11 +72,13 @@ Public Class StationPlugInTests
 
     <Fact>
     Public Sub WqxrPlayListShowsTheDaysTunes()
-        ' 20:00 in Japan is 07:00 of the 5th in New York (TimeDiff -13): wqxr/20140305.html.
+        ' 20:00 in Japan is 07:00 of the 5th in New York (TimeDiff -13): wqxr/20140305.html. The 08:00
+        ' tune has no "<br>" between composer and title: the cell is its title.
         Dim rows As List(Of String) = OpenDay("WQXR", #3/5/2014 8:00:00 PM#)
         Assert.Equal(New String() {
             "07:05|Wolfgang Amadeus Mozart|Symphony No. 40 in G minor|English Baroque Soloists  John Eliot Gardiner|Philips 426315|http://www.example.com/cd/426315",
-            "07:35|Antonin Dvorak|Serenade for Strings|Academy of St Martin in the Fields|EMI 47412|"}, rows)
+            "07:35|Antonin Dvorak|Serenade for Strings|Academy of St Martin in the Fields|EMI 47412|",
+            "08:00||Greensleeves|Julian Bream|RCA 61583|"}, rows)
     End Sub
 
     <Fact>
