@@ -9,7 +9,8 @@
 '   0x01 -> 0x01    0x18 -> 0x15    0x02 -> 0x02    0x05 (open, with the media path) -> 0x06
 '   0x15 -> 0x11, pause, the header as one data packet with AFFlags 0x0C
 '   0x33 -> 0x21
-'   0x07 -> 0x05, pause, the data packets, pause, 0x1E (end of stream: the client's done code 4)
+'   0x07 -> 0x05, pause, the data packets, pause, 0x1E (end of stream: the client's done code 4;
+'          for a path containing "split", 0x1E goes in two writes, a pause apart)
 '   0x0D (client stops) -> nothing; 0x1B (ping answer) -> nothing
 ' Data packets carry an 8-byte prefix: LocationId (LE32), incarnation (u8), AFFlags (u8),
 ' size including the prefix (LE16).
@@ -19,6 +20,7 @@ Friend Class MmsSession
     Private ReadOnly mId As Integer
     Private mSeq As Integer
     Private mStopRequested As Boolean
+    Private mSplit As Boolean
 
     Public Sub New(station As Station, conn As Conn, id As Integer)
         mStation = station
@@ -46,6 +48,7 @@ Friend Class MmsSession
                 Case &H5
                     Dim path As String = Text.Encoding.Unicode.GetString(msg, 56, msg.Length - 56).TrimEnd(ChrW(0))
                     mStation.WriteLog("#" & mId & " MMS open """ & path & """")
+                    mSplit = path.IndexOf("split", StringComparison.OrdinalIgnoreCase) >= 0
                     ' The client reads byte 63 (1 or 2; it only logs it) and bytes 92-95, the
                     ' packet size, at fixed offsets; the rest of the 148 bytes stays zero.
                     Dim body(107) As Byte
@@ -154,7 +157,7 @@ Friend Class MmsSession
         Bytes.PutLE16(m, 36, cmd)
         Bytes.PutLE16(m, 38, 4)
         Array.Copy(body, 0, m, 40, body.Length)
-        mConn.Send(m)
+        If mSplit AndAlso cmd = &H1E Then mStation.SendSplit(mConn, m) Else mConn.Send(m)
         mStation.WriteLog("#" & mId & " MMS -> 0x" & cmd.ToString("X2"))
     End Sub
 

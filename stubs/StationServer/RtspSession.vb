@@ -5,7 +5,8 @@
 '   DESCRIBE       -> SDP: the first a=control is the request URL, a=maxps is the packet size,
 '                     a=pgmpu carries the ASF header (base64), one m=audio with a=control:audio.
 '                     A URL containing "nortsp" gets 404 instead (to make the client fall back to MMS).
-'   GET_PARAMETER  -> 200, no body (before PLAY and as keep-alive while data flows)
+'   GET_PARAMETER  -> 200, no body (before PLAY and as keep-alive while data flows; for a URL
+'                     containing "split", a reply while data flows goes in two writes, a pause apart)
 '   SETUP          -> 200 with Session: <id>;timeout=<s> and the Transport echoed
 '   PLAY           -> 200, nothing else in that write
 '   SET_PARAMETER  -> body read, 200 without a body; after PLAY, pause, then the data frames,
@@ -23,6 +24,7 @@ Friend Class RtspSession
     Private mPlaying As Boolean
     Private mSetUp As Boolean
     Private mTornDown As Boolean
+    Private mInData As Boolean
     Private mUrl As String = ""
     Private mCSeq As Integer = 100
 
@@ -114,7 +116,11 @@ Friend Class RtspSession
         If extraHeaders IsNot Nothing Then text &= extraHeaders
         If body IsNot Nothing Then text &= "Content-Length: " & body.Length & vbCrLf
         text &= vbCrLf & body
-        mConn.Send(Bytes.Ascii(text))
+        If mInData AndAlso mUrl.IndexOf("split", StringComparison.OrdinalIgnoreCase) >= 0 Then
+            mStation.SendSplit(mConn, Bytes.Ascii(text))
+        Else
+            mConn.Send(Bytes.Ascii(text))
+        End If
         mStation.WriteLog("#" & mId & " RTSP -> " & status)
     End Sub
 
@@ -145,6 +151,7 @@ Friend Class RtspSession
     ''' <summary>Answers requests that arrive while data flows (keep-alive GET_PARAMETER,
     ''' TEARDOWN) between two frames. False once the client tears down or closes.</summary>
     Private Function ServiceClient() As Boolean
+        mInData = True
         Do
             Dim req As Request = ReadRequest(False)
             If req Is Nothing Then Exit Do

@@ -264,6 +264,13 @@ Public Class Station
         Return WaitUntil(Stopwatch.StartNew(), MessageGapMs, Nothing)
     End Function
 
+    ''' <summary>Sends data in two writes, MessageGapMs apart, cut in the middle (for paths
+    ''' containing "split"). False if the connection ends or the server stops.</summary>
+    Friend Function SendSplit(conn As Conn, data As Byte()) As Boolean
+        Dim half As Integer = data.Length \ 2
+        Return conn.Send(data.Take(half).ToArray()) AndAlso Gap() AndAlso conn.Send(data.Skip(half).ToArray())
+    End Function
+
     ''' <summary>When the i-th ASF packet is due, in ms after the first one.</summary>
     Friend Function AsfDueMs(i As Integer) As Long
         If PacketIntervalMs >= 0 Then Return CLng(i) * PacketIntervalMs

@@ -87,6 +87,10 @@ Public Class RecordingTests
         Assert.Equal({4}, r.DoneCds)
         AssertFile(r.Infos.Single(), base, ".asf", "ASF")
         Assert.Equal(eSt.AsfHeaderLength + eSt.AsfPacketCount * eSt.AsfPacketSize, r.Infos.First().FileSize)
+        ' The end command arriving in two reads is taken whole from the second.
+        r = Record(eSt.MmsUrl("split"), True, -1, base)
+        Assert.Equal({4}, r.DoneCds)
+        Assert.Equal(eSt.AsfHeaderLength + eSt.AsfPacketCount * eSt.AsfPacketSize, r.Infos.Single().FileSize)
     End Sub
 
     <Fact>
@@ -96,6 +100,18 @@ Public Class RecordingTests
         Assert.Equal({5}, r.DoneCds)
         AssertFile(r.Infos.Single(), base, ".asf", "ASF")
         Assert.Equal(eSt.AsfHeaderLength + eSt.AsfPacketCount * eSt.AsfPacketSize, r.Infos.First().FileSize)
+        ' A reply to the keep-alive (sent after the 1 s session timeout) arriving in two reads
+        ' between the frames is passed over whole, and every frame is kept.
+        eSt.PacketIntervalMs = 100
+        eSt.RtspSessionTimeout = 1
+        Try
+            r = Record(eSt.RtspUrl("split"), False, -1, base)
+        Finally
+            eSt.PacketIntervalMs = 5
+            eSt.RtspSessionTimeout = 60
+        End Try
+        Assert.Equal({5}, r.DoneCds)
+        Assert.Equal(eSt.AsfHeaderLength + eSt.AsfPacketCount * eSt.AsfPacketSize, r.Infos.Single().FileSize)
     End Sub
 
     <Fact>

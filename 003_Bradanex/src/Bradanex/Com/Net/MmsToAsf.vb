@@ -91,16 +91,19 @@ Public Class MmsToAsf
 
         packetType = 5
         Dim i As Integer = AFMUtil.IndexOf(eReceiveBuff, sCommandIdBytes, 0, readLen)
-        If i >= 0 Then
+        ' コマンドの途中までしか届いていない場合はデータとして処理し、残りは次の読み込みを待つ
+        If i >= 4 AndAlso i - 4 + 40 <= readLen Then
             Dim preOffset As Integer = i - 4
             Array.Copy(eReceiveBuff, preOffset, eCmdHeaderReceive.Header, _
                 0, 40)
             Dim headerLen As Integer = eCmdHeaderReceive.CommandLen + 4 * 4
 
-            Array.Copy(eReceiveBuff, preOffset + headerLen, eReceiveBuff, _
-                preOffset, readLen - (preOffset + headerLen))
-            eBuffOffset = readLen - headerLen
-            packetType = 2
+            If preOffset + headerLen <= readLen Then
+                Array.Copy(eReceiveBuff, preOffset + headerLen, eReceiveBuff, _
+                    preOffset, readLen - (preOffset + headerLen))
+                eBuffOffset = readLen - headerLen
+                packetType = 2
+            End If
         End If
 
         Return packetType

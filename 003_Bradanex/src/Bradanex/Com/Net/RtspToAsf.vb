@@ -502,6 +502,8 @@ Partial Public Class RtspToAsf : Inherits StreamToAsf
                     ' asfデータパケットが見つかるまでデータオフセットを進む
                     Dim nIdx As Integer = AFMUtil.IndexOf(eReceiveBuff, _
                         StreamToFile.sReplyHeaderEndBytes, totalLen, readLen)
+                    ' 応答の終わりがまだ届いていない場合は、残して次の読み込みを待つ
+                    If nIdx < 0 Then Throw New Exception
                     Dim newReadLen As Integer = readLen - (nIdx + 4)
                     Array.Copy(eReceiveBuff, nIdx + 4, eReceiveBuff, totalLen, newReadLen)
                     readLen -= (nIdx + 4 - totalLen)
