@@ -22,6 +22,12 @@ Public Class CNRsvRec
     Private eUserStop As Boolean
 
     Private eAfm As AvFileMaker = Nothing
+    ' The timer threads and StopRec read and set eUserStop and eAfm under this lock.
+    Private eLock As New Object()
+
+    ' The last recording time handed out as a file name, shared by all reservations.
+    Private Shared sLastFileTime As DateTime
+    Private Shared sFileTimeLock As New Object()
 
     '---------------------各種デリゲート宣言---------------------
 
@@ -100,12 +106,14 @@ Public Class CNRsvRec
 
     Public Sub StopRec()
         ' Set before stopping, so timer threads that wake later skip their work.
-        eUserStop = True
-        If OnRecording Then
-            eAfm.StopRec()
+        SyncLock eLock
+            eUserStop = True
+            If OnRecording Then
+                eAfm.StopRec()
 
-            eAfm = Nothing
-        End If
+                eAfm = Nothing
+            End If
+        End SyncLock
     End Sub
 
     '開始時刻になったのでレコーディング準備（ファイル作成など）を行う
@@ -121,20 +129,28 @@ Public Class CNRsvRec
         Thread.Sleep(d)
 
         ''再生終了操作を2009/08/21追加。
-        If Not eUserStop Then
+        SyncLock eLock
+            If Not eUserStop Then
 
 
-            eAfm = New AvFileMaker(eConnUrl, Nothing, Text.Encoding.Default.CodePage, CNInit.Rec_ReceiveBuffSize, CNInit.Rec_ReadTimeout)
+                eAfm = New AvFileMaker(eConnUrl, Nothing, Text.Encoding.Default.CodePage, CNInit.Rec_ReceiveBuffSize, CNInit.Rec_ReadTimeout)
 
-            AddHandler eAfm.RecProgressEvent, AddressOf DispRecProgress
-            AddHandler eAfm.RecTimeSpanEvent, AddressOf DispRecTimeSpan
-            AddHandler eAfm.RecDoneEvent, AddressOf DoRecDoneOpe
-            AddHandler eAfm.SentAvFileInfoEvent, AddressOf SentAvFileInfo
+                AddHandler eAfm.RecProgressEvent, AddressOf DispRecProgress
+                AddHandler eAfm.RecTimeSpanEvent, AddressOf DispRecTimeSpan
+                AddHandler eAfm.RecDoneEvent, AddressOf DoRecDoneOpe
+                AddHandler eAfm.SentAvFileInfoEvent, AddressOf SentAvFileInfo
 
-            ' The name is a timestamp down to 100 ns, so rows starting in the same second still
-            ' get distinct files.
-            eAfm.StartRec(CNConst.AudioFileFolder & "\" & DateTime.Now.ToString("yyyyMMddHHmmssfffffff"), eNeedConvertTimeCodeToRelative, eMmsPri)
-        End If
+                ' The name is a timestamp down to 100 ns, moved past the last one handed out, so rows
+                ' starting together still get distinct files.
+                Dim fileTime As DateTime
+                SyncLock sFileTimeLock
+                    fileTime = DateTime.Now
+                    If fileTime <= sLastFileTime Then fileTime = sLastFileTime.AddTicks(1)
+                    sLastFileTime = fileTime
+                End SyncLock
+                eAfm.StartRec(CNConst.AudioFileFolder & "\" & fileTime.ToString("yyyyMMddHHmmssfffffff"), eNeedConvertTimeCodeToRelative, eMmsPri)
+            End If
+        End SyncLock
 
         eStartTimerThread = Nothing
     End Sub
@@ -146,11 +162,14 @@ Public Class CNRsvRec
         Thread.Sleep(d)
 
         ''再生終了操作を2009/08/21追加。
-        If Not eUserStop Then
-            eAfm.StopRec()
+        ' A recording that never started (eAfm is Nothing) has nothing to stop.
+        SyncLock eLock
+            If Not eUserStop AndAlso OnRecording Then
+                eAfm.StopRec()
 
-            eAfm = Nothing
-        End If
+                eAfm = Nothing
+            End If
+        End SyncLock
         eEndTimerThread = Nothing
     End Sub
 
