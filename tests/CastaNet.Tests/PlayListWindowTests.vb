@@ -298,6 +298,10 @@ Public Class PlayListWindowTests
             pf.eTsMi_Edit_Find.PerformClick()
             Assert.Equal("IsViewable", MapState(ff))
             Assert.Equal("Sonata", Find("mozart"))
+            ' An application exit is not held up by the box.
+            Dim e As New FormClosingEventArgs(CloseReason.ApplicationExitCall, False)
+            TestEnv.CallPrivate(ff, "OnFormClosing", e)
+            Assert.False(e.Cancel)
         Finally
             For Each ff As CNFindForm In Application.OpenForms.OfType(Of CNFindForm).ToList() : ff.eBtn_Close.PerformClick() : Next
             CleanUp(TestEnv.TsvName)

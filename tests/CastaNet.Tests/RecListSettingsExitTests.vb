@@ -495,6 +495,10 @@ Public Class RecListSettingsExitTests
         Dim cf As CNChildForm = Nothing
         Try
             Assert.Equal("False", closing({}))
+            ' A system shutdown is not held up by the reservation form.
+            Dim sd As New FormClosingEventArgs(CloseReason.WindowsShutDown, False)
+            TestEnv.CallPrivate(rrf, "OnFormClosing", sd)
+            Assert.False(sd.Cancel)
             ' A reservation is waiting: the form is shown with the question. A station was picked
             ' from the list before its row, of a station typed in, is added and selected.
             rrf.eCmb_Station.SelectedIndex = 0

@@ -45,11 +45,11 @@ Public Class CNFindForm
   End Sub
 
   ''' <summary>
-  ''' Any close except the owner closing becomes a hide, so the instance and its search history are
-  ''' kept.
+  ''' A close by the user becomes a hide, so the instance and its search history are kept. The owner
+  ''' closing, an application exit and a system shutdown close it.
   ''' </summary>
   Private Sub CNFindForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-    If e.CloseReason <> CloseReason.FormOwnerClosing Then
+    If e.CloseReason = CloseReason.UserClosing Then
       e.Cancel = True
       Me.Hide()
     End If

@@ -1090,8 +1090,9 @@ Public Class CNParentForm
     ''' ended.
     ''' </summary>
     Private Sub CloseOpe()
-        ' The reservation form is only ever hidden, so its station list and widths are taken here.
-        If eRrf IsNot Nothing Then eRrf.CloseOpe()
+        ' The user only ever hides the reservation form, so its station list and widths are taken
+        ' here, unless a shutdown has closed it and it took them itself.
+        If eRrf IsNot Nothing AndAlso Not eRrf.IsDisposed Then eRrf.CloseOpe()
         eDom.Save(CNConst.RecCatalogPath)
         CNOpe.XmlDoc.Save(CNConst.PlCatalogPath)
         SaveFormInfo()

@@ -391,13 +391,16 @@ Public Class CNRsvRecForm
 #End Region
 
     ''' <summary>
-    ''' Closing is always cancelled and the window hidden, so the form, its rows and running
-    ''' reservations stay alive and reappear when shown again.
+    ''' A close by the user is cancelled and the window hidden, so the form, its rows and running
+    ''' reservations stay alive and reappear when shown again. An application exit or a system
+    ''' shutdown is not held up.
     ''' </summary>
     Private Sub CNRsvRecForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' 閉じようとしていれば、ウィンドウを隠す
-        e.Cancel = True
-        Me.Hide()
+        ' ユーザーが閉じようとしていれば、ウィンドウを隠す
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
     Private Sub CNRecForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         CloseOpe()
