@@ -498,6 +498,14 @@ Public Interface IWMPMetadataPicture
     <System.Runtime.InteropServices.DispIdAttribute(1052)>
     ReadOnly Property pictureType() As String
     ' Summary:
+    '     The Description property retrieves a description of the picture. It holds the
+    '     interface slot between pictureType and URL.
+    '
+    ' Returns:
+    '     Description of the picture.
+    <System.Runtime.InteropServices.DispIdAttribute(1053)>
+    ReadOnly Property Description() As String
+    ' Summary:
     '     The URL property allows the creator of the work to specify a location at which
     '     users can seek more information about the work. This is not necessarily a link
     '     to the source of the image.

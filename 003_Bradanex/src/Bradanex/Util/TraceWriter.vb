@@ -84,7 +84,8 @@ Namespace Bradanex.Util
             End Get
             Set(ByVal value As String)
                 eOutFilePath = value
-                ' Dropping the listener makes the next line open the file under the new name.
+                ' Closing and dropping the listener makes the next line open the file under the new
+                ' name.
                 MakeFileFullName()
             End Set
         End Property
@@ -103,13 +104,15 @@ Namespace Bradanex.Util
         ''' <summary>ロギングファイルの文字コードを設定する。省略時は Shift_JIS</summary>
         Public Shared Property Encoding() As String
             Get
-                Return eEncoding.BodyName
+                ' WebName, not BodyName: Shift_JIS's body name is iso-2022-jp, another encoding.
+                Return eEncoding.WebName
             End Get
             Set(ByVal value As String)
                 Dim work As String = value
                 ' An unknown name throws here, before the listener is dropped, so the previous
                 ' encoding and file stay in use.
                 eEncoding = System.Text.Encoding.GetEncoding(work)
+                If eTwtl IsNot Nothing Then eTwtl.Close()
                 eTwtl = Nothing
             End Set
         End Property
@@ -162,6 +165,7 @@ Namespace Bradanex.Util
                 eNewLine = value
                 ' Only the writer's line ending changes now. The separators inside the markup
                 ' strings keep the old value until SetParenthesesEtc runs again through IsHTML.
+                If eTwtl IsNot Nothing Then eTwtl.Close()
                 eTwtl = Nothing
             End Set
         End Property
@@ -228,6 +232,7 @@ Namespace Bradanex.Util
                          eOutFileFullName.EndsWith(HTML_FILE_EXT_2)) Then
                     eOutFileFullName = eOutFileFullName + HTML_FILE_EXT_1
                 End If
+                If eTwtl IsNot Nothing Then eTwtl.Close()
                 eTwtl = Nothing '事後処理(FilePath なら自動的に HTML 拡張子変更あり,要フラッシュ)
             Catch
 
@@ -331,9 +336,9 @@ Namespace Bradanex.Util
                     Else '窪地から以前のフレームに戻る場合
                         Dim len As Integer = indentStr.Length
                         ' This loop runs -gap times and removes one indentStr from the front on
-                        ' each step.
+                        ' each step, while any is left (the first line may come from deep down).
                         For i As Integer = 0 To gap + 1 Step -1
-                            eIndentForNest = eIndentForNest.Substring(len)
+                            eIndentForNest = eIndentForNest.Substring(Math.Min(len, eIndentForNest.Length))
                         Next
                     End If
                 End If
