@@ -278,7 +278,8 @@ Public Class CNParentForm
             Dim xe As XmlElement = CNOpe.XmlDoc.DocumentElement
             ' Matches the name attribute written by RegNewStation. The change reaches disk only
             ' when CloseOpe saves CNOpe.XmlDoc.
-            Dim xn As XmlNode = xe.SelectSingleNode("playlist[@name='" & selDispName & "']")
+            ' The name goes in as an XPath concat() of quoted parts, so an apostrophe in it is kept.
+            Dim xn As XmlNode = xe.SelectSingleNode("playlist[@name=concat('" & selDispName.Replace("'", "',""'"",'") & "','')]")
             xe.RemoveChild(xn)
         End If
 
@@ -500,8 +501,8 @@ Public Class CNParentForm
     Private Sub GetRecCatalogDom()
         Try
             ' A missing or unreadable file, or a root other than "reclist", falls through to the
-            ' Catch. The Catch overwrites the file with the initial contents and loads those same
-            ' contents into eDom.
+            ' Catch. The Catch loads the initial contents into eDom and overwrites the file with
+            ' them; eDom has them even when the file cannot be written.
             eDom.Load(CNConst.RecCatalogPath)
             Dim recListElement As XmlElement = eDom.DocumentElement
             If recListElement Is Nothing Then
@@ -515,9 +516,9 @@ Public Class CNParentForm
             ' constructor throws.
             Dim sw As StreamWriter = StreamWriter.Null
             Try
+                eDom.LoadXml(CNConst.RecCatalogInitConts)
                 sw = New StreamWriter(CNConst.RecCatalogPath)
                 sw.WriteLine(CNConst.RecCatalogInitConts)
-                eDom.LoadXml(CNConst.RecCatalogInitConts)
             Catch ex As Exception
                 ComUtil.WriteLog(ex.ToString, 1)
             Finally

@@ -211,23 +211,24 @@ Public Class CNRsvRecForm
         ' カレンダーフォームを表示
         Dim sp As FormStartPosition = FormStartPosition.Manual
         Dim location As Point = Cursor.Position
-        Dim calForm As New CNPlayListCalendarForm()
-        calForm.MonthCalendar1.SelectionStart = DateTime.Now
-        calForm.StartPosition = sp
-        calForm.Location = location
-        calForm.Owner = Me
-        If calForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ' 日付が選択されていれば、 時刻が00:00になっている
-            Dim dTime As DateTime = calForm.MonthCalendar1.SelectionStart
-            Dim today As DateTime = DateTime.Now
-            If DateTime.Compare(dTime.Date, today.Date) = 0 Then
-                ' 選択された日付が今日
-                ' 時刻を今にする
-                dTime = today
+        Using calForm As New CNPlayListCalendarForm()
+            calForm.MonthCalendar1.SelectionStart = DateTime.Now
+            calForm.StartPosition = sp
+            calForm.Location = location
+            calForm.Owner = Me
+            If calForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                ' 日付が選択されていれば、 時刻が00:00になっている
+                Dim dTime As DateTime = calForm.MonthCalendar1.SelectionStart
+                Dim today As DateTime = DateTime.Now
+                If DateTime.Compare(dTime.Date, today.Date) = 0 Then
+                    ' 選択された日付が今日
+                    ' 時刻を今にする
+                    dTime = today
+                End If
+                ' ComboBox にセット
+                SetDateControl(dTime)
             End If
-            ' ComboBox にセット
-            SetDateControl(dTime)
-        End If
+        End Using
 
     End Sub
 #End Region

@@ -395,10 +395,11 @@ Namespace Bradanex.Util
         ''' ランダム文字列を生成する
         ''' </summary>
         Public Shared Function CreateRandomStr(ByVal size As Integer) As String
-            Dim rngcsp As New System.Security.Cryptography.RNGCryptoServiceProvider
-            Dim bs(size - 1) As Byte
-            rngcsp.GetBytes(bs)
-            Return Convert.ToBase64String(bs)
+            Using rngcsp As New System.Security.Cryptography.RNGCryptoServiceProvider
+                Dim bs(size - 1) As Byte
+                rngcsp.GetBytes(bs)
+                Return Convert.ToBase64String(bs)
+            End Using
         End Function
 
         ''' <summary>
@@ -539,7 +540,7 @@ Namespace Bradanex.Util
                 If (byte1 >= &HA1 AndAlso byte1 <= &HFE AndAlso byte2 >= &HA1 AndAlso byte2 <= &HFE) OrElse (byte1 = &H8E AndAlso byte2 >= &HA1 AndAlso byte2 <= &HDF) Then
                     eucJpMode += 2
                     i += 1
-                ElseIf len - 2 > i AndAlso byte1 = &H8E AndAlso byte2 >= &HA1 AndAlso byte2 <= &HFE AndAlso byts(i + 2) >= &HA1 AndAlso byts(i + 2) <= &HFE Then
+                ElseIf len - 2 > i AndAlso byte1 = &H8F AndAlso byte2 >= &HA1 AndAlso byte2 <= &HFE AndAlso byts(i + 2) >= &HA1 AndAlso byts(i + 2) <= &HFE Then
                     eucJpMode += 3
                     i += 2
                 End If
@@ -850,7 +851,9 @@ Namespace Bradanex.Util
             Try
                 If fileName.ToLower.EndsWith(ICO_EXT) Then
                     'アイコンの場合
-                    bmp = New System.Drawing.Icon(fileName).ToBitmap
+                    Using ico As New System.Drawing.Icon(fileName)
+                        bmp = ico.ToBitmap
+                    End Using
                 Else
                     'アイコン以外の場合
                     bmp = New Bitmap(fileName)

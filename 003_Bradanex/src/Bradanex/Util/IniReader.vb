@@ -128,10 +128,9 @@ Public Class IniReader
                         If IsTarget Then
                             Dim keyVal As String() = GetKeyAndVal(line)
                             If keyVal IsNot Nothing Then
-                                ' A repeated key makes Hashtable.Add throw. The empty Catch then
-                                ' ends the scan, so keys after the repeat are missing from the
-                                ' result.
-                                re.Add(keyVal(0), keyVal(1))
+                                ' A repeated key keeps its first value, as GetValue reads it, and
+                                ' the scan goes on.
+                                If Not re.ContainsKey(keyVal(0)) Then re.Add(keyVal(0), keyVal(1))
                             End If
                         End If
                     End If

@@ -90,7 +90,7 @@ Namespace Bradanex.Com.Net
         ''' <param name="streamUrl">ストリームURL</param>
         ''' <param name="avFilePath">AVファイルパス</param>
         ''' <param name="receiveBuff">受信バッファ</param>
-        ''' <param name="readTimeout">読み込みタイムアウト秒数</param>
+        ''' <param name="readTimeout">読み込みタイムアウト(ミリ秒)</param>
         ''' <remarks></remarks>
         Public Sub New(ByVal streamUrl As String, ByVal avFilePath As String, ByVal receiveBuff() As Byte, _
                        ByVal readTimeout As Integer)
@@ -151,9 +151,10 @@ Namespace Bradanex.Com.Net
 
             Me.eServerInfo = New AFMServerInfo(StreamUrl)
 
+            Dim socket As System.Net.Sockets.Socket = Nothing
             Try
                 Dim ipe As New System.Net.IPEndPoint(Me.eServerInfo.Address, Me.eServerInfo.PortNo)
-                Dim socket As New System.Net.Sockets.Socket( _
+                socket = New System.Net.Sockets.Socket( _
                                 System.Net.Sockets.AddressFamily.InterNetwork, _
                                 System.Net.Sockets.SocketType.Stream, _
                                 System.Net.Sockets.ProtocolType.Tcp)
@@ -162,6 +163,7 @@ Namespace Bradanex.Com.Net
                 Me.eStream = New System.Net.Sockets.NetworkStream(socket, True)
             Catch ex As Exception
                 resultConnected = False
+                If socket IsNot Nothing Then socket.Close()
                 WriteLog(ex.ToString(), 1)
             End Try
             Return resultConnected
@@ -176,6 +178,7 @@ Namespace Bradanex.Com.Net
                 Me.eRecDateTime = DateTime.Now
             Catch ex As Exception
                 eBw.Close()
+                Me.eStream.Close()
                 WriteLog(ex.ToString(), 1)
                 Return 3
             End Try
