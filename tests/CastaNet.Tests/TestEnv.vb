@@ -18,6 +18,10 @@ Public Module TestEnv
     Private sParent As CNParentForm
 
     Public Function StartProgram() As CNParentForm
+        ' The tests serve today's list with a 23:59 tune that has not started yet, so each waits
+        ' out the day's last two minutes; the clock then stays on one day until the test ends.
+        Dim toMidnight As TimeSpan = Date.Today.AddDays(1) - Date.Now
+        If toMidnight < TimeSpan.FromMinutes(2) Then Threading.Thread.Sleep(toMidnight + TimeSpan.FromSeconds(1))
         If sParent IsNot Nothing Then Return sParent
         Directory.CreateDirectory(CacheDir)
         Directory.CreateDirectory(AudioDir)
