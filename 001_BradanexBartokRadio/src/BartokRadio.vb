@@ -118,29 +118,29 @@ Public Class BartokRadio : Implements ICNStation
             End If
 
             '列を取得
-            Dim cell08 As String = Util.ComUtil.GetSubstring(lineText, "<td valign=""top"">", "</td>", 0)
+            Dim timeCell As String = Util.ComUtil.GetSubstring(lineText, "<td valign=""top"">", "</td>", 0)
             ' A row without the time cell (a header row) is passed over.
-            If cell08 Is Nothing Then Continue While
+            If timeCell Is Nothing Then Continue While
             ' The link is searched from offset 75 of the cell; a cell without one leaves the
             ' listen label empty and the link Nothing.
-            Dim cell08hed As String = Util.ComUtil.GetSubstring(cell08, "<a href=""", """>", 75)
+            Dim onDemandUrl As String = Util.ComUtil.GetSubstring(timeCell, "<a href=""", """>", 75)
             Dim playOnDemand As String
-            If cell08hed Is Nothing Then
+            If onDemandUrl Is Nothing Then
                 playOnDemand = String.Empty
             Else
                 playOnDemand = "聴く"
             End If
 
             '時刻取得して'.'を':'に変換 (5文字未満ならその全体)
-            Dim time As String = Strings.Left(Me.RemoveHTMLTags(cell08), 5).Replace("."c, ":"c).Trim()
+            Dim time As String = Strings.Left(Me.RemoveHTMLTags(timeCell), 5).Replace("."c, ":"c).Trim()
             '番組表
-            Dim cell12 As String = Util.ComUtil.GetSubstring(lineText, "</td>", "</td>", 0)
+            Dim programCell As String = Util.ComUtil.GetSubstring(lineText, "</td>", "</td>", 0)
 
             '小見出し存在判定
-            Dim hasSmallTitle As Boolean = cell12.Contains("<b>")
+            Dim hasSmallTitle As Boolean = programCell.Contains("<b>")
 
             '番組表文字列からHTMLタグと改行文字を除去
-            Dim workText As String = cell12.Replace(vbLf, String.Empty).Replace("<br>", vbTab)
+            Dim workText As String = programCell.Replace(vbLf, String.Empty).Replace("<br>", vbTab)
             workText = Me.RemoveHTMLTags(workText)
             Dim split() As String = workText.Split(Seplist, StringSplitOptions.None)
 
@@ -160,7 +160,7 @@ Public Class BartokRadio : Implements ICNStation
             Next pt
 
             'オンデマンド情報として返却する配列を作成
-            Dim workArray As String() = New String() {time, progSmallTitle, progDesc, String.Empty, playOnDemand, cell08hed}
+            Dim workArray As String() = New String() {time, progSmallTitle, progDesc, String.Empty, playOnDemand, onDemandUrl}
             ret.Add(workArray)
         End While
 
@@ -171,18 +171,18 @@ Public Class BartokRadio : Implements ICNStation
         Dim sr As New System.IO.StringReader(htmlText)
         Dim sb As New System.Text.StringBuilder()
         Dim tag As Boolean = False
-        Dim result As Char() = New Char(1) {}
+        Dim buff As Char() = New Char(1) {}
         While sr.Peek() <> -1
-            sr.Read(result, 0, 1)
+            sr.Read(buff, 0, 1)
             ' Everything from "<" to ">" is dropped, including a stray ">"; an unclosed "<" drops
             ' the rest.
-            If result(0) = "<"c Then
+            If buff(0) = "<"c Then
                 tag = True
-            ElseIf result(0) = ">"c Then
+            ElseIf buff(0) = ">"c Then
                 tag = False
             Else
                 If tag = False Then
-                    sb.Append(result(0))
+                    sb.Append(buff(0))
                 End If
             End If
         End While
