@@ -113,8 +113,8 @@ Public Class Wqxr : Implements ICNStation
         ComUtil.WriteLog("[tuneList]" & tuneList, 2)
         ' CR and LF become spaces so words on separate source lines stay apart once tags are
         ' stripped.
-        tuneList = tuneList.Replace(ChrW(13), " "). _
-                            Replace(ChrW(10), " ")
+        tuneList = tuneList.Replace(vbCr, " "). _
+                            Replace(vbLf, " ")
         Dim fromIndex As Integer = 0
         Do
             Dim tuneInfo As String = ComUtil.GetSubstring(tuneList, "<tr>", "</tr>", _
@@ -129,51 +129,51 @@ Public Class Wqxr : Implements ICNStation
             Dim cnt As Integer = 0
             ' Only the first five cells are read, and cell 1 is skipped on purpose.
             Do While cnt < 5
-                Dim selTune As String = _
+                Dim cell As String = _
                      ComUtil.GetSubstring(tuneInfo, "<td", "</td>", fIdx, fIdx)
                 ' Putting back the "<" of the "<td" delimiter makes the rest of the cell's
                 ' opening tag, up to its ">", look like a tag, so RemoveHTMLTags strips it.
-                selTune = "<" & selTune
+                cell = "<" & cell
                 Select Case cnt
                     Case 0 '開始時間
-                        selTune = RemoveHTMLTags(selTune).Trim
-                        retValue(0) = selTune
-                        ComUtil.WriteLog("[startTime]" & selTune, 2)
+                        cell = RemoveHTMLTags(cell).Trim
+                        retValue(0) = cell
+                        ComUtil.WriteLog("[startTime]" & cell, 2)
                     Case 1 '作曲者と曲名
                     Case 2 '作曲者
                         ' The composer is the text before the first "<br>"; the title is
                         ' everything from that "<br>" on, and the "<br>" itself is removed as
                         ' a tag. With no "<br>" (or no cell) the whole cell is the title.
-                        Dim brIdx As Integer = Math.Max(selTune.IndexOf("<br>"), 0)
-                        Dim selComp As String = selTune.Substring(0, brIdx)
-                        selComp = RemoveHTMLTags(selComp).Trim
-                        retValue(1) = selComp
-                        ComUtil.WriteLog("[composer ]" & selComp, 2)
+                        Dim brIdx As Integer = Math.Max(cell.IndexOf("<br>"), 0)
+                        Dim composer As String = cell.Substring(0, brIdx)
+                        composer = RemoveHTMLTags(composer).Trim
+                        retValue(1) = composer
+                        ComUtil.WriteLog("[composer ]" & composer, 2)
                         '曲名
-                        selTune = selTune.Remove(0, brIdx)
-                        selTune = RemoveHTMLTags(selTune).Trim
-                        retValue(2) = selTune
-                        ComUtil.WriteLog("[tuneName ]" & selTune, 2)
+                        cell = cell.Remove(0, brIdx)
+                        cell = RemoveHTMLTags(cell).Trim
+                        retValue(2) = cell
+                        ComUtil.WriteLog("[tuneName ]" & cell, 2)
                     Case 3 '演奏者等
                         ' "<br>" becomes two spaces so names on separate lines stay apart
                         ' after tag removal.
-                        selTune = selTune.Replace("<br>", "  ")
-                        selTune = RemoveHTMLTags(selTune).Trim
-                        retValue(3) = selTune
-                        ComUtil.WriteLog("[player   ]" & selTune, 2)
+                        cell = cell.Replace("<br>", "  ")
+                        cell = RemoveHTMLTags(cell).Trim
+                        retValue(3) = cell
+                        ComUtil.WriteLog("[player   ]" & cell, 2)
                     Case 4 'CD No.とそのリンク
-                        selTune = selTune.Replace("<br>", "  ")
-                        Dim aIdx As Integer = selTune.IndexOf("<a")
+                        cell = cell.Replace("<br>", "  ")
+                        Dim aIdx As Integer = cell.IndexOf("<a")
                         Dim cdNo As String
                         Dim cdUrl As String
                         ' With no anchor the whole cell is the CD number and the link is
                         ' empty.
                         If aIdx < 0 Then
-                            cdNo = selTune
+                            cdNo = cell
                             cdUrl = String.Empty
                         Else
-                            cdNo = selTune.Substring(0, aIdx)
-                            cdUrl = selTune.Remove(0, aIdx)
+                            cdNo = cell.Substring(0, aIdx)
+                            cdUrl = cell.Remove(0, aIdx)
                             ' The link is the href value between its opening quote and the
                             ' closing quote followed by " target=".
                             cdUrl = ComUtil.GetSubstring(cdUrl, "<a href=" & Chr(34), _
@@ -192,7 +192,7 @@ Public Class Wqxr : Implements ICNStation
             If retValue(0).Trim.Length > 0 Then list.Add(retValue)
         Loop 'メインループ
 
-        '4. リストを返す
+        'リストを返す
         Return list
 
     End Function
