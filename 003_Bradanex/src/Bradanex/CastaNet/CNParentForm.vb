@@ -117,8 +117,8 @@ Public Class CNParentForm
     End Sub
 
     Private Sub eTsMi_Set_Stations_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eTsMi_Set_Stations.Click
-        Dim stn As CNChildForm = CType(eTsMi_Set_Stations.Tag, CNChildForm)
-        SetStation(stn)
+        Dim cf As CNChildForm = CType(eTsMi_Set_Stations.Tag, CNChildForm)
+        SetStation(cf)
     End Sub
 
     Private Sub eTsMi_Win_DropDownOpened(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eTsMi_Win.DropDownOpened
@@ -221,8 +221,8 @@ Public Class CNParentForm
                 For Each icf As ICNChildForm In MdiChildren
                     icf.StartPlayBtn.BackColor = SystemColors.Control
                 Next
-                For Each selTN As TreeNode In eTvw_Stations.Nodes
-                    For Each tn As TreeNode In selTN.Nodes
+                For Each rootTN As TreeNode In eTvw_Stations.Nodes
+                    For Each tn As TreeNode In rootTN.Nodes
                         ' Index 0 is the CNPlaying image added in SetStationList. All other
                         ' station nodes use 9, and OpenChildForm reads 0 as playing.
                         tn.ImageIndex = 9
@@ -297,7 +297,7 @@ Public Class CNParentForm
         ' Nothing when no child is active, and every step below accepts that.
         Dim icf As ICNChildForm = CType(Me.ActiveMdiChild, ICNChildForm)
         ReMergeMenuAndToolStrip(icf)
-        SelectComboItem(icf)
+        SelectNodeOfChildForm(icf)
 
         If icf Is Nothing Then
             If eFf IsNot Nothing Then
@@ -417,8 +417,8 @@ Public Class CNParentForm
 
         ' The trailing spaces give the bold root labels extra width, because node width is
         ' measured with the tree's normal font.
-        Dim tNodeFromDll As New TreeNode("番組表(DLL)  ")
-        Dim tNodeFromTsv As New TreeNode("番組表(TSV)  ")
+        Dim tNodeFromDll As New TreeNode(CNConst.NODE_NAME_DLL)
+        Dim tNodeFromTsv As New TreeNode(CNConst.NODE_NAME_TSV)
         Dim fnt As New Font(eTvw_Stations.Font, FontStyle.Bold)
         tNodeFromDll.NodeFont = fnt
         tNodeFromTsv.NodeFont = fnt
@@ -475,7 +475,7 @@ Public Class CNParentForm
     End Sub
 
     Private Sub SetControls()
-        Me.Text = "CastaNet"
+        Me.Text = CNConst.FORM_PARENT_TITLE
 
         ' The tags carry the MdiLayout that SetLayoutMdi reads.
         eTsMi_Win_Cas.Tag = MdiLayout.Cascade
@@ -520,7 +520,7 @@ Public Class CNParentForm
                 sw = New StreamWriter(CNConst.RecCatalogPath)
                 sw.WriteLine(CNConst.RecCatalogInitConts)
             Catch ex As Exception
-                ComUtil.WriteLog(ex.ToString, 1)
+                ComUtil.WriteLog(ex.ToString, LogLevel.C_Error)
             Finally
                 sw.Close()
             End Try
@@ -639,23 +639,23 @@ Public Class CNParentForm
         If frm.ShowDialog = DialogResult.OK Then
             Dim plName As String = Nothing
             Dim plPart As String = Nothing
-            Dim baseDate As String = Nothing
-            Dim dispName As String
+            Dim plUrlPart As String = Nothing
+            Dim plUrl As String
             Dim dteDate As Date
             Try
-                dispName = frm.eTbx_PlayListUrl.Text.Trim
-                Dim posSla As Integer = dispName.LastIndexOf("/"c)
-                Dim posUso As Integer = dispName.LastIndexOf("_"c)
-                Dim posDot As Integer = dispName.LastIndexOf("."c)
+                plUrl = frm.eTbx_PlayListUrl.Text.Trim
+                Dim posSla As Integer = plUrl.LastIndexOf("/"c)
+                Dim posUso As Integer = plUrl.LastIndexOf("_"c)
+                Dim posDot As Integer = plUrl.LastIndexOf("."c)
                 ' For a URL ending ".../st_yyyyMMdd.txt", plName is "st" and plPart is everything
                 ' up to and including the last "/". A missing "_" or ".", fewer than eight date
                 ' characters, or an unparsable date all throw and end in the error box below.
-                plName = dispName.Substring(posSla + 1, posUso - posSla - 1)
-                plPart = dispName.Substring(0, posSla + 1)
+                plName = plUrl.Substring(posSla + 1, posUso - posSla - 1)
+                plPart = plUrl.Substring(0, posSla + 1)
                 ' The eight characters between the last "_" and the last "." are read as yyyyMMdd.
                 ' They are copied into a ten-character buffer as yyyy/MM/dd, with the slashes at
                 ' index 4 and 7, so Convert.ToDateTime can parse it.
-                Dim objDate() As Char = dispName.ToCharArray(posUso + 1, posDot - posUso - 1)
+                Dim objDate() As Char = plUrl.ToCharArray(posUso + 1, posDot - posUso - 1)
                 Dim dte(9) As Char
                 dte(4) = "/"c
                 dte(7) = "/"c
@@ -665,7 +665,7 @@ Public Class CNParentForm
                 dteDate = Convert.ToDateTime(New String(dte))
                 ' The template keeps everything through the "_" and replaces the date and
                 ' extension with "@yyyyMMdd@.txt".
-                baseDate = dispName.Substring(0, posUso + 1) & "@yyyyMMdd@.txt"
+                plUrlPart = plUrl.Substring(0, posUso + 1) & "@yyyyMMdd@.txt"
             Catch
                 MessageBox.Show("URLが不正です。", _
                         "エラー", _
@@ -676,7 +676,7 @@ Public Class CNParentForm
 
             Dim stn As New CNComStation
             stn.DispName = plName
-            stn.PlayListUrlPart = baseDate
+            stn.PlayListUrlPart = plUrlPart
             Dim fName As String = plName & ".ini"
             ComUtil.WriteLog("[放送局の設定ファイル名]" & fName, 2)
             Dim ssi As CNSaveStationInit = CNOpe.SetAndSaveStationInit(fName, stn)
@@ -773,7 +773,7 @@ Public Class CNParentForm
             For Each dr In rlf.DataTable1.Rows
                 Dim dispName As String = CType(dr("放送局"), String)
                 Dim dTime As Date = CType(dr("現地時間"), Date)
-                Dim date_ As Date = dTime.Date
+                Dim dateLcl As Date = dTime.Date
                 Dim no As Integer = CType(dr("No"), Integer)
                 Dim rsv As Boolean = CType(dr("予約"), Boolean)
                 Dim rec As Boolean = CType(dr("録音"), Boolean)
@@ -783,7 +783,7 @@ Public Class CNParentForm
                         ' A row is matched to an open child form by its title, and only the first
                         ' match is updated.
                         If cf.Text = dispName Then
-                            CNOpe.UpdatePlayListCache(cf.Ope, date_, no, rsv, rec)
+                            CNOpe.UpdatePlayListCache(cf.Ope, dateLcl, no, rsv, rec)
                             Exit For
                         End If
                     End If
@@ -1038,7 +1038,7 @@ Public Class CNParentForm
         Return stn
     End Function
 
-    Private Sub SelectComboItem(ByVal icf As ICNChildForm)
+    Private Sub SelectNodeOfChildForm(ByVal icf As ICNChildForm)
         If icf Is Nothing Then
             eTvw_Stations.SelectedNode = Nothing
         Else
@@ -1067,7 +1067,7 @@ Public Class CNParentForm
             AxWindowsMediaPlayer1.URL = streamUrl
             Me.Text = "CastaNet －" & playingInfo
         Catch ex As ApplicationException
-            ComUtil.WriteLog(ex.ToString, 1)
+            ComUtil.WriteLog(ex.ToString, LogLevel.C_Error)
             MessageBox.Show("再生できません", _
                     "エラー", _
                     MessageBoxButtons.OK, _
