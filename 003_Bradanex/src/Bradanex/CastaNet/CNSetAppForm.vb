@@ -55,7 +55,7 @@ Public Class CNSetAppForm
         ' Rows and columns must match DataTable1's six columns in order. SetPlayListView,
         ' SelectFont and SelectColor style row index 3 by number, and only that row is marked
         ' reserved and recorded. Keep at least four rows, with that sample at index 3.
-        Dim strArray(,) As String = { _
+        Dim arr(,) As String = { _
             {"False", "False", "08:18 08/17", "19:18 08/16", "Mozart", "Ser enade (Wind) in E Flat, K. 375"}, _
             {"False", "False", "08:48 08/17", "19:48 08/16", "Arensky", "Piano Trio No. 1 in D minor, Op. 32"}, _
             {"False", "False", "09:22 08/17", "20:22 08/16", "Chopin", "Piano Concerto No. 2 in F minor, Op. 21"}, _
@@ -63,8 +63,6 @@ Public Class CNSetAppForm
             {"False", "False", "10:21 08/17", "21:21 08/16", "Dvorak", "Violin Concerto in A minor"}, _
             {"False", "False", "11:00 08/17", "22:00 08/16", "V Williams", "Fantasia on ""Greensleeves"""}, _
             {"False", "False", "11:06 08/17", "22:06 08/17", "Chopin", "Four Nocturnes, Op. 48 & 55"}}
-
-        Dim arr As String(,) = strArray
 
         For row As Integer = 0 To arr.GetLength(0) - 1
             Dim rowwork As DataRow = DataTable1.NewRow

@@ -59,8 +59,8 @@ Public Class CNSetStationForm
 
         Me.eTbx_StationInfo.Text = Me.eStation.DispInfo
 
-        Me.eTtp_MmsPri.SetToolTip(Me.eLbl_MmsPri, "ストリームURLのスキームがMMSのときに、RTSPでの通信を試みません")
-        Me.eTtp_MmsPri.SetToolTip(Me.eChk_MmsPri, "ストリームURLのスキームがMMSのときに、RTSPでの通信を試みません")
+        Me.eTtp_MmsPri.SetToolTip(Me.eLbl_MmsPri, CNConst.TTP_HINT_MMSPRI)
+        Me.eTtp_MmsPri.SetToolTip(Me.eChk_MmsPri, CNConst.TTP_HINT_MMSPRI)
 
     End Sub
 
