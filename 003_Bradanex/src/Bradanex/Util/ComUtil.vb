@@ -685,13 +685,13 @@ Namespace Bradanex.Util
                     End If
                     '全角・半角を区別する場合
                     If distZenHan Then
-                        Dim aSi As Integer = If(zen, 2, 0)
-                        Dim zSi As Integer = If(zen, 6, 4)
+                        Dim capSi As Integer = If(zen, 2, 0)
+                        Dim smlSi As Integer = If(zen, 6, 4)
                         '全角・半角のいずれか
-                        Dim stZen As String = charRgx.Substring(aSi, 1)
-                        Dim stHan As String = charRgx.Substring(zSi, 1)
+                        Dim stCap As String = charRgx.Substring(capSi, 1)
+                        Dim stSml As String = charRgx.Substring(smlSi, 1)
                         '正規表現文字列取得
-                        charRgx = stZen & "|"c & stHan
+                        charRgx = stCap & "|"c & stSml
                     End If
                     '変換済みフラグ更新
                     isOchar = True

@@ -154,19 +154,19 @@ Public Class IniWriter
             ' Strikeout.
             Dim fstyle As Integer = CInt(val.Style)
             Dim sstyle As String = ""
-            If fstyle = 0 Then
+            If fstyle = FontStyle.Regular Then
                 sstyle = "Regular"
             End If
-            If (fstyle And 1) = 1 Then
+            If (fstyle And FontStyle.Bold) = FontStyle.Bold Then
                 sstyle &= "Bold+"
             End If
-            If (fstyle And 2) = 2 Then
+            If (fstyle And FontStyle.Italic) = FontStyle.Italic Then
                 sstyle &= "Italic+"
             End If
-            If (fstyle And 4) = 4 Then
+            If (fstyle And FontStyle.Underline) = FontStyle.Underline Then
                 sstyle &= "Underline+"
             End If
-            If (fstyle And 8) = 8 Then
+            If (fstyle And FontStyle.Strikeout) = FontStyle.Strikeout Then
                 sstyle &= "Strikeout+"
             End If
             ' A 9-point Bold Italic font gives "name,9,Bold+Italic+", while Regular alone is

@@ -108,10 +108,9 @@ Namespace Bradanex.Util
                 Return eEncoding.WebName
             End Get
             Set(ByVal value As String)
-                Dim work As String = value
                 ' An unknown name throws here, before the listener is dropped, so the previous
                 ' encoding and file stay in use.
-                eEncoding = System.Text.Encoding.GetEncoding(work)
+                eEncoding = System.Text.Encoding.GetEncoding(value)
                 If eTwtl IsNot Nothing Then eTwtl.Close()
                 eTwtl = Nothing
             End Set
