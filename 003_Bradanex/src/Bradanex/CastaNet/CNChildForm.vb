@@ -164,7 +164,6 @@ Public Class CNChildForm
     '
     Private Sub eTsItm_Stn_PlayList_Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eTspBtn_Stn_PlayList_Refresh.Click, eTsMi_Stn_PlayList_Refresh.Click
         Dim d As Nullable(Of Date) = Nothing
-        d = Nothing
         ' No date and no cache: the current list is fetched again.
         SetPlayList(Me, d, False)
     End Sub
@@ -316,7 +315,7 @@ Public Class CNChildForm
     End Sub
     '
     ' Closed, not FormClosed: Mono disposes an MDI child (its grid columns too) between the two.
-    Private Sub CNChildForm_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub CNChildForm_Closed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Closed
         RaiseEvent DecrementPlayListFormNumEvent()
         CloseOpe(Me)
     End Sub
@@ -387,16 +386,15 @@ Public Class CNChildForm
         cf.TNode.SelectedImageIndex = 0
 
         Dim timeDiff As Integer = cf.Ope.Station.TimeDiff
-        Dim curDateJpn As Date = cf.Ope.PlayListDTimeJpn.AddHours(timeDiff).Date
-        Dim todayJpn As Date = DateTime.Now.AddHours(timeDiff).Date
-        If curDateJpn <> todayJpn Then
+        Dim curDateLcl As Date = cf.Ope.PlayListDTimeJpn.AddHours(timeDiff).Date
+        Dim todayLcl As Date = DateTime.Now.AddHours(timeDiff).Date
+        If curDateLcl <> todayLcl Then
         End If
 
         If sUrl.StartsWith("@") Then
             sUrl = sUrl.Substring(1)
         End If
-        Dim s As String = GetPlayingTune(cf)
-        cf.StartPlaying(sUrl, s)
+        cf.StartPlaying(sUrl, GetPlayingTune(cf))
     End Sub
     '
     ' 再生中情報再表示.
@@ -623,9 +621,9 @@ Public Class CNChildForm
             ' The base file name is the current time to 100 ns (14 date-time digits plus 7
             ' fraction digits, 21 characters in all), so two recordings started in one second
             ' still get different names.
-            Dim oneBoxFn As String = CNConst.AudioFileFolder & "\" & DateTime.Now.ToString("yyyyMMddHHmmssfffffff")
+            Dim filePathBase As String = CNConst.AudioFileFolder & "\" & DateTime.Now.ToString(CNConst.REC_FILE_TIMESTAMP_FORMAT)
             Dim dstMmsPri As Boolean = CNOpe.StationInstances(cf.Ope.Station).Ope_MmsPri
-            cf.Afm.StartRec(oneBoxFn, isHTTP, dstMmsPri)
+            cf.Afm.StartRec(filePathBase, isHTTP, dstMmsPri)
         Else
             Dim dlgRslt As DialogResult = MessageBox.Show("録音を停止してよろしいですか？", "録音停止", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
             If dlgRslt = DialogResult.Yes Then
@@ -638,8 +636,7 @@ Public Class CNChildForm
     End Sub
     '
     Private Shared Sub TimerTickOpe(ByVal cf As CNChildForm)
-        Dim timeNow As Date = DateTime.Now
-        Dim curMinute As Integer = timeNow.Minute
+        Dim curMinute As Integer = DateTime.Now.Minute
         ' The timer ticks every 1000 ms, but the work runs only when the minute changes. The timer
         ' is stopped while working because SetPlayingTune can reload the whole list and DoEvents
         ' calls pump messages, which would otherwise let the next tick re-enter.
@@ -668,8 +665,7 @@ Public Class CNChildForm
                 ' is starting switches playback to this station.
                 Dim titleStation As String = ComUtil.GetSubstring(frm.Text, "《", "》", 0)
                 If cf.Text = titleStation Then
-                    Dim newInfo As String = GetPlayingTune(cf)
-                    frm.Text = "CastaNet" & newInfo
+                    frm.Text = CNConst.FORM_PARENT_TITLE & GetPlayingTune(cf)
                 Else
                     If isOnclock Then ListenRadio(cf)
                 End If
@@ -720,8 +716,7 @@ Public Class CNChildForm
         If rowIndex = -1 Then
             Return
         End If
-        Dim v As Object = cf.DataGridView1.Rows(rowIndex).Cells("CD_URL").Value
-        Dim url As String = TryCast(v, String)
+        Dim url As String = TryCast(cf.DataGridView1.Rows(rowIndex).Cells("CD_URL").Value, String)
         ' TryCast yields Nothing for DBNull, and a station may hand "" for no link: both land here.
         If String.IsNullOrEmpty(url) Then
             cf.ShowMessageToStatusBar("URLが設定されていません")

@@ -106,16 +106,16 @@ Public Class CNComStation
       Dim sr As New IO.StringReader(playListText)
       Dim i As Integer = 0
       Do
-        Dim l As String = sr.ReadLine()
-        If String.IsNullOrEmpty(l) Then
+        Dim oneLine As String = sr.ReadLine()
+        If String.IsNullOrEmpty(oneLine) Then
           Exit Do
         End If
         ' This runs before the split, so a cell can carry line breaks without its tabs being
         ' affected.
-        l = l.Replace("<br>", Environment.NewLine)
+        oneLine = oneLine.Replace("<br>", Environment.NewLine)
         ' StringSplitOptions.None keeps empty cells, so column positions stay aligned across rows.
-        Dim a As String() = l.Split(tabSep, StringSplitOptions.None)
-        result.Add(a)
+        Dim arr As String() = oneLine.Split(tabSep, StringSplitOptions.None)
+        result.Add(arr)
         i += 1
       Loop
     Catch ex As Exception

@@ -32,12 +32,12 @@ Namespace Bradanex.CastaNet
         Shared Sub New()
             ' Plug-in assemblies are loaded with this Internet-zone evidence.
             Dim zone As New System.Security.Policy.Zone(Global.System.Security.SecurityZone.Internet)
-            Dim _zone As Object() = {zone}
-            Dim _host As Object() = {}
+            Dim hostEvidence As Object() = {zone}
+            Dim assemblyEvidence As Object() = {}
 
             ' ★サンドボックスの作成★
             ' インターネットゾーンの権限で読み込む
-            CNOpe.sEvidence = New Global.System.Security.Policy.Evidence(_zone, _host)
+            CNOpe.sEvidence = New Global.System.Security.Policy.Evidence(hostEvidence, assemblyEvidence)
 
         End Sub
 
@@ -251,8 +251,8 @@ Namespace Bradanex.CastaNet
             ' Both dates are shifted by the same TimeDiff and cut to whole days, so this compares
             ' calendar days in station-local time. With TimeDiff -8, 05:00 Japan time becomes
             ' 21:00 of the previous local day.
-            Dim nowDTJ As Date = nowDTimeLcl.AddHours(tDiff).Date
-            If pListDTL = nowDTJ Then
+            Dim nowDTL As Date = nowDTimeLcl.AddHours(tDiff).Date
+            If pListDTL = nowDTL Then
                 ' 日付が同じなら、報告する番組番号を算出する。
                 Dim pt As DataTable = ope.PlayListTable
                 Try
@@ -268,7 +268,7 @@ Namespace Bradanex.CastaNet
                 Catch ex As Exception
                     ComUtil.WriteLog(ex.ToString, 2)
                 End Try
-            ElseIf pListDTL = nowDTJ.AddDays(-1) Then
+            ElseIf pListDTL = nowDTL.AddDays(-1) Then
                 retNo = -1
             End If
             Return retNo
@@ -313,8 +313,7 @@ Namespace Bradanex.CastaNet
                 Dim dmDT As String = dTimeLcl.ToString("yyyyMMdd")
                 Dim sb As New Text.StringBuilder
                 For Each sArr As String() In kvp.Value
-                    Dim sArrLength As Integer = 0
-                    For i As Integer = sArrLength To sArr.Length - 1
+                    For i As Integer = 0 To sArr.Length - 1
                         ' Field 8 (No) is not written, because GetPlayList renumbers the entries
                         ' on load.
                         If i = 8 Then Continue For
@@ -460,7 +459,7 @@ Namespace Bradanex.CastaNet
                     Dim saveIniFileName As String = playListName & ".ini"
                     ComUtil.WriteLog("[放送局の設定ファイル名]" & saveIniFileName, 2)
                     Dim saveStationInit As CNSaveStationInit = SetAndSaveStationInit(saveIniFileName, station)
-                    sStationInstances.Add(CType(station, ICNStation), saveStationInit)
+                    sStationInstances.Add(station, saveStationInit)
 
                 Catch ex As Exception
                     ComUtil.WriteLog(ex.ToString, 1)
@@ -493,9 +492,9 @@ Namespace Bradanex.CastaNet
                 Dim playListTable As DataTable = ope.PlayListTable
                 playListTable.Clear()
                 ' XML catalog stations carry a header row at index 0 (stream URL, time difference,
-                ' info), so their rows start at 1; isComruStation is that start index.
-                Dim isComruStation As Integer = If(TypeOf ope.Station Is CNComStation, 1, 0)
-                For i As Integer = isComruStation To pList.Count - 1
+                ' info), so their rows start at 1; iStart is that start index.
+                Dim iStart As Integer = If(TypeOf ope.Station Is CNComStation, 1, 0)
+                For i As Integer = iStart To pList.Count - 1
                     Dim sArr As String() = pList(i)
                     Dim dr As DataRow = playListTable.NewRow
                     ' If sArr(0) does not parse, the row keeps 23:59 of the local day, one minute
@@ -607,11 +606,11 @@ Namespace Bradanex.CastaNet
                 ' XML定義の放送局
                 If TypeOf ope.Station Is CNComStation Then
                     ' １行目に特殊な基本情報が入っている
-                    ope.Station.StreamUrl = CType(pList(0)(0), String)
+                    ope.Station.StreamUrl = pList(0)(0)
                     ' These header values replace whatever the ini file set for this station, on
                     ' every load.
                     ope.Station.TimeDiff = Convert.ToInt32(pList(0)(1))
-                    ope.Station.DispInfo = CType(pList(0)(2), String) & vbCrLf & vbCrLf _
+                    ope.Station.DispInfo = pList(0)(2) & vbCrLf & vbCrLf _
                         & "[番組表URL]" & ope.Station.PlayListUrlPart
                     iStart = 1
                 End If
@@ -724,7 +723,7 @@ Namespace Bradanex.CastaNet
 
             Dim conts As String = webClass.TextConts
             ' A "@WEB_ERR@" prefix marks a failed download and is treated like a cancel.
-            If conts.StartsWith("@WEB_ERR@") Then
+            If conts.StartsWith(CNConst.WEB_ERR_PREFIX) Then
                 Return Nothing
             End If
 

@@ -126,7 +126,7 @@ Public Class CNUtil
         End If
         ' With an empty grid this is 0, the loop never runs, and the not-found dialog is shown.
         Dim scrEndRow As Integer = dgv.Rows.Count
-        If CNFindInfo.FindDirect = 0 Then
+        If CNFindInfo.FindDirect = CNConst.FIND_DIRECT_DOWNWARD Then
             If row < scrEndRow - 1 Then
                 row += 1
             Else
@@ -140,7 +140,7 @@ Public Class CNUtil
             End If
         End If
         Dim regStr As String = MakeRegexStr(CNFindInfo.FindStr, CNFindInfo.DistBigAndSmall, CNFindInfo.DistHanAndZen)
-        Dim preFindRow As Integer = row, idx As Integer = 0, bl As Boolean = False, msg As String = Nothing
+        Dim preFindRow As Integer = row, idx As Integer = 0, found As Boolean = False, msg As String = Nothing
         ' Each row is visited exactly once, with the selected row last, so a lone match in the
         ' selected row is still found.
         While idx < scrEndRow
@@ -156,8 +156,8 @@ Public Class CNUtil
             If CNFindInfo.UseRegex Then
                 Try
                     For Each value As String In cellValues
-                        bl = Regex.IsMatch(value, CNFindInfo.FindStr)
-                        If bl Then
+                        found = Regex.IsMatch(value, CNFindInfo.FindStr)
+                        If found Then
                             Exit While
                         End If
                     Next
@@ -170,15 +170,15 @@ Public Class CNUtil
                 ' MakeRegexStr also selects the plain, case-sensitive Contains test.
                 If regStr = Nothing Then
                     For Each value As String In cellValues
-                        bl = value.Contains(CNFindInfo.FindStr)
-                        If bl Then
+                        found = value.Contains(CNFindInfo.FindStr)
+                        If found Then
                             Exit While
                         End If
                     Next
                 Else
                     For Each value As String In cellValues
-                        bl = Regex.IsMatch(value, regStr)
-                        If bl Then
+                        found = Regex.IsMatch(value, regStr)
+                        If found Then
                             Exit While
                         End If
                     Next
@@ -186,7 +186,7 @@ Public Class CNUtil
             End If
             ' Exit While leaves before this advance, so after a match preFindRow still names the
             ' matching row.
-            If CNFindInfo.FindDirect = 0 Then
+            If CNFindInfo.FindDirect = CNConst.FIND_DIRECT_DOWNWARD Then
                 If preFindRow < scrEndRow - 1 Then
                     preFindRow += 1
                 Else
@@ -201,7 +201,7 @@ Public Class CNUtil
             End If
             idx += 1
         End While
-        If bl Then
+        If found Then
             ' Mono keeps the earlier row selected too, though MultiSelect is off.
             dgv.ClearSelection()
             dgv.Rows(preFindRow).Selected = True
@@ -266,10 +266,10 @@ Public Class CNWeb
         End Get
     End Property
 
-    Public Sub GetTextConts(obj As Object)
+    Public Sub GetTextConts(arg As Object)
         ' TextConts reads Nothing until this call finishes.
         eTextConts = Nothing
-        Dim webArg As CNWebArg = CType(obj, CNWebArg)
+        Dim webArg As CNWebArg = CType(arg, CNWebArg)
         ' GetEncoding and Headers.Add run outside the Try. A negative code page, or a header
         ' string not in "Name: value" form, throws to the caller instead of producing an error
         ' result.
@@ -283,7 +283,7 @@ Public Class CNWeb
         Catch ex As Exception
             ' Failures come back in TextConts as "@WEB_ERR@" followed by the message, so callers
             ' test that prefix. Errors whose message contains "404" are not logged.
-            eTextConts = "@WEB_ERR@" + ex.Message
+            eTextConts = CNConst.WEB_ERR_PREFIX + ex.Message
             If Not ex.Message.Contains("404") Then
                 Util.ComUtil.WriteLog(ex.ToString, 1)
             End If
