@@ -95,17 +95,17 @@ Public Class CNRecListForm
             opWrap = oTsBtn.Checked
             eTsMi_Disp_Wrap.Checked = opWrap
         End If
-        Dim op_ As DataGridViewAutoSizeRowsMode
-        Dim oc_ As DataGridViewTriState
+        Dim rowsMode As DataGridViewAutoSizeRowsMode
+        Dim wrapMode As DataGridViewTriState
         If opWrap Then
-            op_ = DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders
-            oc_ = DataGridViewTriState.True
+            rowsMode = DataGridViewAutoSizeRowsMode.AllCellsExceptHeaders
+            wrapMode = DataGridViewTriState.True
         Else
-            op_ = DataGridViewAutoSizeRowsMode.None
-            oc_ = DataGridViewTriState.False
+            rowsMode = DataGridViewAutoSizeRowsMode.None
+            wrapMode = DataGridViewTriState.False
         End If
-        DataGridView1.AutoSizeRowsMode = op_
-        DataGridView1.DefaultCellStyle.WrapMode = oc_
+        DataGridView1.AutoSizeRowsMode = rowsMode
+        DataGridView1.DefaultCellStyle.WrapMode = wrapMode
     End Sub
 
     Private Sub ContextMenuStrip1_Opened(ByVal sender As Object, ByVal e As System.EventArgs) Handles ContextMenuStrip1.Opened
@@ -123,13 +123,13 @@ Public Class CNRecListForm
     Private Sub eTsMi_Wrap_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles eTsMi_Wrap.Click
         If DataGridView1.SelectedRows.Count = 0 Then Exit Sub
         Dim row As DataGridViewRow = DataGridView1.SelectedRows(0)
-        Dim oc_ As DataGridViewTriState
+        Dim wrapMode As DataGridViewTriState
         If eTsMi_Wrap.Checked Then
-            oc_ = DataGridViewTriState.True
+            wrapMode = DataGridViewTriState.True
         Else
-            oc_ = DataGridViewTriState.False
+            wrapMode = DataGridViewTriState.False
         End If
-        row.DefaultCellStyle.WrapMode = oc_
+        row.DefaultCellStyle.WrapMode = wrapMode
         ' The height is recomputed by hand because AutoSizeRowsMode may be None, which would leave
         ' the row at its old height.
         row.Height = row.GetPreferredHeight(row.Index, DataGridViewAutoSizeRowMode.AllCellsExceptHeader, True)
@@ -151,17 +151,17 @@ Public Class CNRecListForm
             Dim cellV As String = CType(row.Cells("ファイル名").Value, String)
             Dim dataFileName As String = CNConst.AudioFileFolder & "\" & cellV
             Dim msg As String = "保存しました。"
-            Dim ico_ As MessageBoxIcon = CType(MessageBoxIcon.Information, MessageBoxIcon)
+            Dim icon As MessageBoxIcon = MessageBoxIcon.Information
             Try
                 ' An existing target file is overwritten.
                 File.Copy(dataFileName, ofd.FileName, True)
             Catch ex As Exception
                 msg = "保存できませんでした。"
-                ico_ = CType(MessageBoxIcon.Error, MessageBoxIcon)
+                icon = MessageBoxIcon.Error
                 Call WriteLog(ex.ToString, LogLevel.C_Error)
             End Try
 
-            MessageBox.Show(msg, "名前を付けて保存", MessageBoxButtons.OK, ico_)
+            MessageBox.Show(msg, "名前を付けて保存", MessageBoxButtons.OK, icon)
         End If
     End Sub
 
@@ -211,7 +211,7 @@ Public Class CNRecListForm
     End Sub
 
     ' Closed, not FormClosed: Mono disposes an MDI child (its grid columns too) between the two.
-    Private Sub CNRecListForm_FormClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
+    Private Sub CNRecListForm_Closed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Closed
         ' The count event is raised before CloseOpe writes notes and widths.
         RaiseEvent DecrementRecListFormNumEvent()
         CloseOpe()
@@ -259,11 +259,11 @@ Public Class CNRecListForm
 
     Public Sub AddNewRow(ByVal recTag As XmlElement)
         Try
-            Dim avl_ As Boolean = Convert.ToBoolean(recTag.GetElementsByTagName("available")(0).InnerText)
+            Dim available As Boolean = Convert.ToBoolean(recTag.GetElementsByTagName("available")(0).InnerText)
             ' Entries hidden by DeleteRow stay in the XML with available set to False and are
             ' skipped here. Text Convert.ToBoolean cannot read throws, and the Catch below drops
             ' the row.
-            If avl_ = False Then Exit Sub
+            If available = False Then Exit Sub
             Dim value As DataRow = DataTable1.NewRow
 
             '録音日時

@@ -185,7 +185,7 @@ Public Class CNRsvListForm
                                     ' least nine items.
                                     Dim dr As DataRow = Me.DataTable1.NewRow
                                     With dr
-                                        .Item("放送局") = CType(ccf, Form).Text
+                                        .Item("放送局") = ccf.Text
                                         .Item("日本時間") = Jdt
                                         .Item("現地時間") = dt
                                         .Item("作曲") = sarr(1)

@@ -48,13 +48,13 @@ Public Class CNRsvRec
 
         'パスの先頭に「@」が見つかった場合は、時刻コードから相対時刻への変換を行わない。
         eNeedConvertTimeCodeToRelative = Not (connUrl.StartsWith("@"))
-        Dim peek = connUrl
+        Dim url = connUrl
         If Not eNeedConvertTimeCodeToRelative Then
-            peek = connUrl.Substring(1)
+            url = connUrl.Substring(1)
         End If
 
         eRowNo = rowNo
-        eConnUrl = peek     '時刻コードから相対時刻への変換なし。「@」は削ったパス情報を代入
+        eConnUrl = url      '時刻コードから相対時刻への変換なし。「@」は削ったパス情報を代入
         eStartTime = startTime
         eEndTime = endTime
         eMmsPri = mmsPri
@@ -186,7 +186,7 @@ Public Class CNRsvRec
     Private Sub DispRecTimeSpan(ByVal ticks As Long)
         ' The recorder reports milliseconds and a TimeSpan tick is 100 ns, so ×10000 converts. For
         ' example, 90500 ms becomes 905,000,000 ticks and shows as " 00:01:30".
-        Dim ts As New TimeSpan(ticks * 10000)
+        Dim ts As New TimeSpan(ticks * TimeSpan.TicksPerMillisecond)
         Dim tsStr = String.Format(" {0:00}:{1:00}:{2:00}", ts.Hours, ts.Minutes, ts.Seconds)
         eProgressCell.DataGridView.Invoke(eDispRecTimeSpan, tsStr)
     End Sub
@@ -196,11 +196,11 @@ Public Class CNRsvRec
     Private Sub DoRecDoneOpe(ByVal doneCd As Integer)
 
         ' Index 0 holds the message, 1 the colour and 2 the flag.
-        Dim nfo = CNUtil.GetRecDoneInfo(doneCd)
+        Dim recInfo = CNUtil.GetRecDoneInfo(doneCd)
 
-        Dim msg = CStr(nfo(0))
-        Dim backColor = CType(nfo(1), Color)
-        Dim recTsItmChangeDisp = CBool(nfo(2))
+        Dim msg = CStr(recInfo(0))
+        Dim backColor = CType(recInfo(1), Color)
+        Dim recTsItmChangeDisp = CBool(recInfo(2))
 
         Try
 

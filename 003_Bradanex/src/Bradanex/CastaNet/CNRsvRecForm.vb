@@ -125,8 +125,8 @@ Public Class CNRsvRecForm
             Dim duplicated As Boolean = False
             Dim message As String = "登録しました。"
             Dim icon As MessageBoxIcon = MessageBoxIcon.Information
-            For Each eIt As Object In Me.eCmb_Station.Items
-                Dim vStationUrl As StationUrl = DirectCast(eIt, StationUrl)
+            For Each item As Object In Me.eCmb_Station.Items
+                Dim vStationUrl As StationUrl = DirectCast(item, StationUrl)
                 If station = vStationUrl.Station AndAlso _
                     streamUrl = vStationUrl.Url Then
                     ' 重複の場合
@@ -172,8 +172,8 @@ Public Class CNRsvRecForm
             ' 削除しようとする放送局と、ストリームURLの組み合わせの存在をチェック
             Dim message As String = "登録されていません。"
             Dim icon As MessageBoxIcon = MessageBoxIcon.Exclamation
-            For Each eIt As Object In Me.eCmb_Station.Items
-                Dim vStationUrl As StationUrl = DirectCast(eIt, StationUrl)
+            For Each item As Object In Me.eCmb_Station.Items
+                Dim vStationUrl As StationUrl = DirectCast(item, StationUrl)
                 If station = vStationUrl.Station AndAlso _
                     streamUrl = vStationUrl.Url Then
                     '  存在する場合
@@ -209,11 +209,10 @@ Public Class CNRsvRecForm
     Private Sub eBtn_Rec_Date_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles eBtn_Rec_Date.Click
 
         ' カレンダーフォームを表示
-        Dim sp As FormStartPosition = FormStartPosition.Manual
         Dim location As Point = Cursor.Position
         Using calForm As New CNPlayListCalendarForm()
             calForm.MonthCalendar1.SelectionStart = DateTime.Now
-            calForm.StartPosition = sp
+            calForm.StartPosition = FormStartPosition.Manual
             calForm.Location = location
             calForm.Owner = Me
             If calForm.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -403,7 +402,7 @@ Public Class CNRsvRecForm
             Me.Hide()
         End If
     End Sub
-    Private Sub CNRecForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    Private Sub CNRsvRecForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         CloseOpe()
 
     End Sub
@@ -418,8 +417,8 @@ Public Class CNRsvRecForm
 
         ' MMS優先　ToolTip
         ' eTtp_MmsPri
-        eTtp_MmsPri.SetToolTip(eLbl_MmsPri, "ストリームURLのスキームがMMSのときに、RTSPでの通信を試みません")
-        eTtp_MmsPri.SetToolTip(eChk_MmsPri, "ストリームURLのスキームがMMSのときに、RTSPでの通信を試みません")
+        eTtp_MmsPri.SetToolTip(eLbl_MmsPri, CNConst.TTP_HINT_MMSPRI)
+        eTtp_MmsPri.SetToolTip(eChk_MmsPri, CNConst.TTP_HINT_MMSPRI)
 
     End Sub
     Private Sub SetStationComboBox()
@@ -646,8 +645,8 @@ Public Class CNRsvRecForm
         ' ＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊＊
         ' 全て取得
         Dim stationUrls As New Text.StringBuilder()
-        For Each eIt As Object In Me.eCmb_Station.Items
-            Dim vStationUrl As StationUrl = DirectCast(eIt, StationUrl)
+        For Each item As Object In Me.eCmb_Station.Items
+            Dim vStationUrl As StationUrl = DirectCast(item, StationUrl)
             stationUrls.Append(vStationUrl.Station)
             stationUrls.Append(Environment.NewLine)
             stationUrls.Append(vStationUrl.Url)
