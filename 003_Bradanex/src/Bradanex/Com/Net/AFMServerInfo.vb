@@ -80,7 +80,7 @@ Namespace Bradanex.Com.Net
                             End If
                         Next a
                         If Me.eAddress Is Nothing Then
-                            Throw New System.Net.Sockets.SocketException(11001) 'Host not found
+                            Throw New System.Net.Sockets.SocketException(System.Net.Sockets.SocketError.HostNotFound)
                         End If
                     End If
                 End If

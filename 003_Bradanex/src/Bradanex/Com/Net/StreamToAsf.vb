@@ -201,16 +201,12 @@ Namespace Bradanex.Com.Net
                     Me.eBw.Write(asfPacket, 0, asfPacket.Length)
 
                     'Asfデータパケット個数更新
-                    Dim tmpDataPacketsCount As Long = Me.eAsfDataPacketsCount
-                    tmpDataPacketsCount += 1
-                    Me.eAsfDataPacketsCount = tmpDataPacketsCount
+                    Me.eAsfDataPacketsCount += 1
 
                     WriteLog("[ASFパケットの累計個数]" & Me.eAsfDataPacketsCount, 3)
 
                     'Asfファイルサイズ更新
-                    Dim tmpFileSize As Long = Me.eAsfTotalFileSize
-                    tmpFileSize += asfPacket.Length
-                    Me.eAsfTotalFileSize = tmpFileSize
+                    Me.eAsfTotalFileSize += asfPacket.Length
 
                 Next asfPacket
             Catch ex As Exception
@@ -279,9 +275,9 @@ Namespace Bradanex.Com.Net
                 eAvFi.RecDateTime = Me.eRecDateTime
                 eAvFi.RecType = "ASF"
                 eAvFi.PlayTime = playDuration
-                If playDuration > 0 Then eAvFi.BitRate = CInt((dataPacketCapa * 8) / (playDuration / 10000000) / 1000)
+                If playDuration > 0 Then eAvFi.BitRate = CInt((dataPacketCapa * 8) / (playDuration / TimeSpan.TicksPerSecond) / 1000)
                 eAvFi.FileSize = eAsfTotalFileSize
-                eAvFi.FileName = IO.Path.GetFileName(eAvFilePath_)
+                eAvFi.FileName = IO.Path.GetFileName(eRecFilePath)
 
 
             Catch ex As Exception
@@ -299,9 +295,9 @@ Namespace Bradanex.Com.Net
             Static sendTimeBuff As Byte() = New Byte(7) {}
 
             '* エラー訂正データの開始位置を求める
-            Dim errCrrctnDataFlgs As Byte = asfPacket(3)
-            Dim eccts As New AsfPpiTypeSize(errCrrctnDataFlgs)
-            Dim readIdx As Integer = 5 + eccts.GetNeededSize()
+            Dim lengthTypeFlags As Byte = asfPacket(3)
+            Dim ppiTypeSize As New AsfPpiTypeSize(lengthTypeFlags)
+            Dim readIdx As Integer = 5 + ppiTypeSize.GetNeededSize()
             Array.Clear(sendTimeBuff, 0, sendTimeBuff.Length)
             Array.Copy(asfPacket, readIdx, sendTimeBuff, 0, 4)
 
@@ -338,7 +334,7 @@ Namespace Bradanex.Com.Net
             '**************************
 
             '* readIdx = エラー訂正データの開始位置
-            Me.ConvertTimeCodeToRelative(asfPacket, readIdx + 6, eccts.HasMultiplePayloads)
+            Me.ConvertTimeCodeToRelative(asfPacket, readIdx + 6, ppiTypeSize.HasMultiplePayloads)
         End Sub
 
         Private Sub ConvertTimeCodeToRelative(ByVal asfPacket As Byte(), ByVal payloadDataStartIdx As Integer, _

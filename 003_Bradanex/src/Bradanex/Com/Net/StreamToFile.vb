@@ -64,7 +64,7 @@ Namespace Bradanex.Com.Net
 
         Protected eBw As System.IO.BinaryWriter = System.IO.BinaryWriter.Null
         Protected eUserStop As Boolean
-        Protected eAvFilePath_ As String
+        Protected eRecFilePath As String
         Protected eAvFi As AFMFileInfo = Nothing
         Protected eRecDateTime As DateTime
         Protected eReadTimeout As Integer
@@ -111,11 +111,10 @@ Namespace Bradanex.Com.Net
             Dim rtnCd As Integer = -1
 
             Me.eRecProgress.Invoke("接続しています...")
-            Dim resultConnect As Boolean = Me.DoConnect()
-            If resultConnect Then
+            If Me.DoConnect() Then
                 Me.eRecProgress.Invoke("通信しています...")
 
-                Me.eAvFilePath_ = eAvFilePath & "_" & recNo & Me.FileExt
+                Me.eRecFilePath = eAvFilePath & "_" & recNo & Me.FileExt
                 rtnCd = Me.DoRec()
             Else
                 rtnCd = 2
@@ -174,7 +173,7 @@ Namespace Bradanex.Com.Net
         Private Function DoRec() As Integer
 
             Try
-                eBw = New System.IO.BinaryWriter(IO.File.Open(eAvFilePath_, IO.FileMode.Create))
+                eBw = New System.IO.BinaryWriter(IO.File.Open(eRecFilePath, IO.FileMode.Create))
                 Me.eRecDateTime = DateTime.Now
             Catch ex As Exception
                 eBw.Close()
@@ -247,7 +246,7 @@ Namespace Bradanex.Com.Net
         Private Function ReadPacket(ByRef doneCd As Integer) As Integer
 
             'Static Init
-            Static readTimeoutTicks As Integer = Me.eReadTimeout * 10000
+            Static readTimeoutTicks As Integer = Me.eReadTimeout * TimeSpan.TicksPerMillisecond
 
             Dim OffSet As Integer = eBuffOffset
             Do

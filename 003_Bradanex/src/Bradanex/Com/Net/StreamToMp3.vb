@@ -63,7 +63,7 @@ Namespace Bradanex.Com.Net
             eAvFi.RecType = "MP3"
             eAvFi.PlayTime = recTime.Ticks
             eAvFi.FileSize = eMp3TotalFileSize
-            eAvFi.FileName = IO.Path.GetFileName(eAvFilePath_)
+            eAvFi.FileName = IO.Path.GetFileName(eRecFilePath)
 
         End Sub
     End Class
