@@ -62,7 +62,7 @@ Public Class CNRecListForm
         ' InitializeComponent() 呼び出しの後で初期化を追加します。
         eDom = dom
         eTNode = tNode
-        eDtfi.FullDateTimePattern = "yyyyMMddHHmmssfffffff"
+        eDtfi.FullDateTimePattern = CNConst.REC_FILE_TIMESTAMP_FORMAT
     End Sub
 
     Private Sub CNRecListForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load

@@ -148,7 +148,7 @@ Public Class CNRsvRec
                     If fileTime <= sLastFileTime Then fileTime = sLastFileTime.AddTicks(1)
                     sLastFileTime = fileTime
                 End SyncLock
-                eAfm.StartRec(CNConst.AudioFileFolder & "\" & fileTime.ToString("yyyyMMddHHmmssfffffff"), eNeedConvertTimeCodeToRelative, eMmsPri)
+                eAfm.StartRec(CNConst.AudioFileFolder & "\" & fileTime.ToString(CNConst.REC_FILE_TIMESTAMP_FORMAT), eNeedConvertTimeCodeToRelative, eMmsPri)
             End If
         End SyncLock
 
